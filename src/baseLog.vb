@@ -1060,6 +1060,68 @@ FoundField:
 
     End Function
 
+    Function sqlDB(ByVal sql As String) As Integer
+
+        '---------------------------------------------------------------------------------------
+        'Description: Runs an action query on cn; returns the rows it touched (0 on error)
+        '---------------------------------------------------------------------------------------
+
+        Try
+            Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn)
+            sqlDB = cmd.ExecuteNonQuery()
+            cmd = Nothing
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "eLog database")
+            sqlDB = 0
+        End Try
+
+    End Function
+
+    'Number of rows the command's SELECT returns
+    Function RowCount(ByVal cmd As SqlServerCe.SqlCeCommand) As Integer
+
+        Dim RS As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader()
+        Do While RS.Read
+            RowCount += 1
+        Loop
+        RS.Close()
+
+    End Function
+
+    Function CheckBoxVal(ByVal chk As CheckBox) As Integer
+
+        If chk.Checked Then
+            CheckBoxVal = 1
+        Else
+            CheckBoxVal = 0
+        End If
+
+    End Function
+
+    'Number in a text box, 0 when empty
+    Function Nz(ByVal strValue As String) As Double
+
+        If Trim(strValue) = "" Then
+            Nz = 0
+        Else
+            Nz = CDbl(strValue)
+        End If
+
+    End Function
+
+    'Text for an hours box
+    Function IBstr(ByVal dblValue As Double) As String
+
+        IBstr = CStr(dblValue)
+
+    End Function
+
+    Sub ShowErrors(ByVal e As SqlServerCe.SqlCeException)
+
+        MsgBox("Native error: " & CStr(e.NativeError) & vbCrLf & e.Message, MsgBoxStyle.Critical, "SQL Server CE error")
+
+    End Sub
+
     Function NoApostrophe(ByVal strString As String) As String
 
         '---------------------------------------------------------------------------------------

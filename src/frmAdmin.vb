@@ -123,7 +123,7 @@ Public Class frmAdmin
         Dim admRead As SqlCeDataReader
         Dim dtNow As Date = Today
         Dim monthNo As Integer = Month(dtNow)
-        Dim dayNo As Integer = Day(dtNow)
+        Dim dayNo As Integer = DateAndTime.Day(dtNow)
         Dim yearNo As Integer = Year(dtNow)
         Dim lngSerial As Long
         lngSerial = Julian_days(yearNo, monthNo, dayNo) + 1000000
