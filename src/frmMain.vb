@@ -29,6 +29,7 @@ Public Class frmMain
         ' check and the labels rerun after every child screen.
         If cnValid = False Then
             Start_eLog()
+            If cnValid = False Then FillInDetails() : Exit Sub
         End If
 
         Dim sql As String = "SELECT blnRegistered FROM tblAdmin"
