@@ -66,10 +66,12 @@ Public Module TestHelpers
                     .Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(f))).Where(Function(s) s <> ""))
                 Seen.Add(f.Text & ": " & text)
                 Dim reply As Object = If(answers.Count > 0, answers.Dequeue(), "OK")
+                ' Answered after this tick, so that a dialog the answer opens gets its own tick.
+                Dim dialog As Form = f
                 If TypeOf reply Is String Then
-                    Click(f, CStr(reply))
+                    f.BeginInvoke(New MethodInvoker(Sub() Click(dialog, CStr(reply))))
                 Else
-                    DirectCast(reply, Action(Of Form))(f)
+                    f.BeginInvoke(New MethodInvoker(Sub() DirectCast(reply, Action(Of Form))(dialog)))
                 End If
                 Exit For
             End If
@@ -154,12 +156,13 @@ Public Module TestHelpers
     Function StartMain() As frmMain
         Dim main As New frmMain
         main.Show()
-        Pump(Function() main.lblOwner.Text <> "" OrElse main.btnSQL.Visible, 10)
+        Pump(Function() main.lblOwner.Text <> "" OrElse Seen.Count > 0, 10)
         Return main
     End Function
 
     ''' <summary>Opens a screen as frmMain's buttons do, but without blocking, so the test can use it.</summary>
     Function Open(Of T As {Form, New})() As T
+        If Not cnValid Then StartMain()
         Dim f As New T
         f.Show()
         Pump()
