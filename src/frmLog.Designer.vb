@@ -233,12 +233,12 @@ Partial Class frmLog
         'cmbRoute
         '
         Me.cmbRoute.Location = New System.Drawing.Point(72, 146)
-        Me.cmbRoute.Size = New System.Drawing.Size(130, 26)
+        Me.cmbRoute.Size = New System.Drawing.Size(120, 26)
         '
         'btnRoute
         '
-        Me.btnRoute.Location = New System.Drawing.Point(206, 146)
-        Me.btnRoute.Size = New System.Drawing.Size(40, 20)
+        Me.btnRoute.Location = New System.Drawing.Point(196, 146)
+        Me.btnRoute.Size = New System.Drawing.Size(48, 22)
         Me.btnRoute.Text = "Save"
         '
         'chkPending
@@ -477,12 +477,12 @@ Partial Class frmLog
         'lblRecords
         '
         Me.lblRecords.Location = New System.Drawing.Point(4, 240)
-        Me.lblRecords.Size = New System.Drawing.Size(56, 20)
+        Me.lblRecords.Size = New System.Drawing.Size(48, 20)
         '
         'btnUpdate
         '
-        Me.btnUpdate.Location = New System.Drawing.Point(60, 240)
-        Me.btnUpdate.Size = New System.Drawing.Size(48, 20)
+        Me.btnUpdate.Location = New System.Drawing.Point(52, 240)
+        Me.btnUpdate.Size = New System.Drawing.Size(58, 22)
         Me.btnUpdate.Text = "Update"
         '
         'btnNew
