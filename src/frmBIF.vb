@@ -600,54 +600,54 @@ Public Class frmBIF
             ' NULL columns leave their box empty as set by ClearControls, and the hours conversion
             ' further down skips empty boxes.
             If Not IsDBNull(reader("BI_Instructor")) Then
-                txtInstruct.Text = IBstr(Math.Round(CDbl(reader("BI_Instructor")), 1))
+                txtInstruct.Text = IBstr(Math.Round(CDbl(reader("BI_Instructor")), 2))
             End If
             If Not IsDBNull(reader("BI_Simulator")) Then
-                txtSim.Text = IBstr(Math.Round(CDbl(reader("BI_Simulator")), 1))
+                txtSim.Text = IBstr(Math.Round(CDbl(reader("BI_Simulator")), 2))
             End If
             If Not IsDBNull(reader("BI_IFR")) Then
-                txtIFR.Text = IBstr(Math.Round(CDbl(reader("BI_IFR")), 1))
+                txtIFR.Text = IBstr(Math.Round(CDbl(reader("BI_IFR")), 2))
             End If
 
             If Not IsDBNull(reader("BI_P1_Day_SE")) Then
-                txtBI_P1_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Day_SE")), 1))
+                txtBI_P1_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Day_SE")), 2))
             End If
             If Not IsDBNull(reader("BI_Dual_Day_SE")) Then
-                txtBI_Dual_Day.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Day_SE")), 1))
+                txtBI_Dual_Day.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Day_SE")), 2))
             End If
             If Not IsDBNull(reader("BI_P1_Night_SE")) Then
-                txtBI_P1_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Night_SE")), 1))
+                txtBI_P1_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Night_SE")), 2))
             End If
             If Not IsDBNull(reader("BI_Dual_Night_SE")) Then
-                txtBI_Dual_Night.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Night_SE")), 1))
+                txtBI_Dual_Night.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Night_SE")), 2))
             End If
 
             ' The multi-engine columns are read after the single-engine ones into the same boxes.
             ' Where both are not NULL, the multi-engine value is the one shown.
             If Not IsDBNull(reader("BI_P1_Day_ME")) Then
-                txtBI_P1_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Day_ME")), 1))
+                txtBI_P1_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Day_ME")), 2))
             End If
             If Not IsDBNull(reader("BI_P2_Day_ME")) Then
-                txtBI_P2_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P2_Day_ME")), 1))
+                txtBI_P2_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P2_Day_ME")), 2))
             End If
             If Not IsDBNull(reader("BI_P3_Day_ME")) Then
-                txtBI_P3_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P3_Day_ME")), 1))
+                txtBI_P3_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P3_Day_ME")), 2))
             End If
             If Not IsDBNull(reader("BI_Dual_Day_ME")) Then
-                txtBI_Dual_Day.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Day_ME")), 1))
+                txtBI_Dual_Day.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Day_ME")), 2))
             End If
 
             If Not IsDBNull(reader("BI_P1_Night_ME")) Then
-                txtBI_P1_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Night_ME")), 1))
+                txtBI_P1_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Night_ME")), 2))
             End If
             If Not IsDBNull(reader("BI_P2_Night_ME")) Then
-                txtBI_P2_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P2_Night_ME")), 1))
+                txtBI_P2_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P2_Night_ME")), 2))
             End If
             If Not IsDBNull(reader("BI_P3_Night_ME")) Then
-                txtBI_P3_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P3_Night_ME")), 1))
+                txtBI_P3_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P3_Night_ME")), 2))
             End If
             If Not IsDBNull(reader("BI_Dual_Night_ME")) Then
-                txtBI_Dual_Night.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Night_ME")), 1))
+                txtBI_Dual_Night.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Night_ME")), 2))
             End If
 
             ' The boxes are only ever set to True here. ClearControls has already set them False.

@@ -34,7 +34,7 @@ Public Class LogTests
                f.cmbRoute.Text = "EGKA-EGHR"
                f.txtDayLdg.Text = "2"
                f.txtRemarks.Text = "Circuits"
-               f.btnUpdate.PerformClick()
+               Press(f.btnUpdate)
                f.tbCntrl.SelectedIndex = 3
                Assert.Equal("G-SING", f.lstView.Items(0).SubItems(1).Text)
                Assert.Equal("EGKA-EGHR", f.lstView.Items(0).SubItems(2).Text)
@@ -56,12 +56,12 @@ Public Class LogTests
         Ui(Sub()
                Dim f As frmLog = Open(Of frmLog)()
                Fill(f, "G-TWIN", "Dual", "1", "2")
-               f.btnUpdate.PerformClick()
+               Press(f.btnUpdate)
                Fill(f, "G-TWIN", "P2", "3", "")
-               f.btnUpdate.PerformClick()
+               Press(f.btnUpdate)
                Fill(f, "G-SING", "Dual", "", "4")
                f.cmbCoPilot.Text = "Self"
-               f.btnUpdate.PerformClick()
+               Press(f.btnUpdate)
            End Sub)
         Assert.Equal("3|1|2|", Row(1, "FltTime,Dual_day_ME,Dual_night_ME,Dual_day_SE"))
         Assert.Equal("3|3||", Row(2, "FltTime,P2_day_ME,P1_day_ME,P2_night_ME"))
@@ -74,10 +74,10 @@ Public Class LogTests
         Ui(Sub()
                Dim f As frmLog = Open(Of frmLog)()
                Fill(f, "G-SING", "P3", "1", "")
-               f.btnUpdate.PerformClick()
+               Press(f.btnUpdate)
                Fill(f, "G-SING", "P1", "1", "")
                f.cmbCommander.Text = ""
-               f.btnUpdate.PerformClick()
+               Press(f.btnUpdate)
            End Sub)
         Assert.Equal({"Invalid data: P2 or P3 times are not valid for single engine aircraft",
                       "Unsuccesful update: Log entry not updated", "Unsuccesful update: Log entry not updated"}, Seen)
@@ -91,7 +91,7 @@ Public Class LogTests
                Dim f As frmLog = Open(Of frmLog)()
                Fill(f, "G-SING", "P1", "1:30", "0:45")
                f.txtIFR.Text = "0:15"
-               f.btnUpdate.PerformClick()
+               Press(f.btnUpdate)
                f.tbCntrl.SelectedIndex = 3
                f.lstView.Items(0).Selected = True
                Assert.Equal("1:30", f.txtDay.Text)
@@ -113,7 +113,7 @@ Public Class LogTests
                f.tbCntrl.SelectedIndex = 3
                Assert.Equal({"E-F", "A-B"}, f.lstView.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text))
                Exec("UPDATE tblAdmin SET intSumDays = 60")
-               f.btnRefresh.PerformClick()
+               Press(f.btnRefresh)
                Assert.Equal({"E-F", "A-B", "C-D"}, f.lstView.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text))
            End Sub)
     End Sub
@@ -133,14 +133,13 @@ Public Class LogTests
                Assert.Equal("1", f.txtDay.Text)
                f.cmbReg.Text = "G-TWIN"
                f.txtDay.Text = "2.5"
-               f.btnUpdate.PerformClick()
+               Press(f.btnUpdate)
                Assert.Equal("2.5|2.5||G-TWIN", Row(7, "FltTime,P1_day_ME,P1_day_SE,strRegn"))
                Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM tblLogtxt"))
-               f.btnRefresh.Visible = True
                f.tbCntrl.SelectedIndex = 3
-               f.btnRefresh.PerformClick()
+               Press(f.btnRefresh)
                f.lstView.Items(0).Selected = True
-               f.btnDelete.PerformClick()
+               Press(f.btnDelete)
            End Sub)
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM tblLogtxt"))
         Assert.Equal("Deleted: Log entry deleted", Seen.Last())
@@ -154,13 +153,13 @@ Public Class LogTests
                Dim f As frmLog = Open(Of frmLog)()
                f.cmbRoute.Text = "EGKA-EGLL"
                Answer("OK")
-               f.btnRoute.PerformClick()
+               Press(f.btnRoute)
                Assert.Equal({"EGKA-EGLL"}, f.cmbRoute.Items.Cast(Of String)())
                Answer(New Action(Of Form)(Sub(box)
                                               DirectCast(box, frmInputBox).cmbRoute.SelectedIndex = 0
                                               Click(box, "Cancel")
                                           End Sub))
-               f.btnRoute.PerformClick()
+               Press(f.btnRoute)
                Assert.Empty(f.cmbRoute.Items)
            End Sub)
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM tblRoute"))

@@ -50,7 +50,7 @@ Public Class StartTests
         Fresh()
         Ui(Sub()
                Dim main As frmMain = StartMain()
-               main.btnHelp.PerformClick()
+               Press(main.btnHelp)
            End Sub)
         Assert.Contains("eLog help file: The eLog help file is a Pocket Word document called eLog.doc", Seen.Single())
     End Sub

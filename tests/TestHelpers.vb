@@ -82,8 +82,20 @@ Public Module TestHelpers
     Sub Click(ByVal parent As Control, ByVal caption As String)
         Dim button As Button = Find(Of Button)(parent).FirstOrDefault(Function(b) b.Text.Replace("&", "") = caption)
         If button Is Nothing Then Throw New InvalidOperationException("No button " & caption & " on " & parent.Text)
+        Press(button)
+    End Sub
+
+    ''' <summary>Clicks a button as a user does: once the screen shows what the last step changed.</summary>
+    Sub Press(ByVal button As Button)
+        Pump(Function() button.Visible, 1)
+        If Not button.Visible Then Throw New InvalidOperationException("The button " & button.Text & " is hidden")
         button.PerformClick()
     End Sub
+
+    ''' <summary>A control of a form that the test knows by name only.</summary>
+    Function Ctl(Of T)(ByVal f As Form, ByVal name As String) As T
+        Return DirectCast(f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), T)
+    End Function
 
     Function Find(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
         Dim found As New List(Of T)
@@ -127,6 +139,18 @@ Public Module TestHelpers
             Exec(File.ReadAllText(Source("src/eLog.sql")))
             If registered Then Exec("UPDATE tblAdmin SET blnRegistered = 1")
         End If
+    End Sub
+
+    ''' <summary>A single and a twin, a captain and a co-pilot, and entries flown on each aircraft.</summary>
+    Sub Seed()
+        Exec("INSERT INTO tblAircraft VALUES ('G-SING', 'Piper', 'PA28', 'Landplane', 'Piston', 0, 0, 0, 0);" &
+             "INSERT INTO tblAircraft VALUES ('G-TWIN', 'Piper', 'PA34', 'Landplane', 'Piston', 1, 1, 0, 0);" &
+             "INSERT INTO tblCommanders (strName, blnArchive) VALUES ('J Smith', 0);" &
+             "INSERT INTO tblCoPilots (strName, blnArchive) VALUES ('A Jones', 0);" &
+             "INSERT INTO tblLogtxt (ID, datDate, strRegn, strCapacity, strCommander, strCoPilot, FltTime, P1_day_SE, Dual_night_SE, blnPending)" &
+             " VALUES (1, '2026-11-01 00:00:00', 'G-SING', 'P1', 'J Smith', 'A Jones', 3, 1, 2, 0);" &
+             "INSERT INTO tblLogtxt (ID, datDate, strRegn, strCapacity, strCommander, FltTime, P2_day_ME, P1_night_ME, IFR, blnPending)" &
+             " VALUES (2, '2026-11-02 00:00:00', 'G-TWIN', 'P2', 'Self', 4, 1.5, 2.5, 0.5, 0)")
     End Sub
 
     ''' <summary>A file of the repository, found from the test's folder upwards.</summary>
