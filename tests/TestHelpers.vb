@@ -18,12 +18,14 @@ Public Module TestHelpers
     Private ReadOnly answers As New Queue(Of Object)
     Private ReadOnly handled As New HashSet(Of Form)
     Private pumpForm As Form
+    Private pumpThread As Thread
 
     ''' <summary>Runs the action on the UI thread, where the program's forms live.</summary>
     Sub Ui(ByVal action As Action)
-        If pumpForm Is Nothing OrElse pumpForm.IsDisposed Then
+        ' Closing the main window ends the program's message loop (Application.Exit): start a new one.
+        If pumpThread Is Nothing OrElse Not pumpThread.IsAlive Then
             Dim ready As New ManualResetEvent(False)
-            Dim thread As New Thread(
+            pumpThread = New Thread(
                 Sub()
                     pumpForm = New Form()
                     Dim handle As IntPtr = pumpForm.Handle
@@ -33,8 +35,8 @@ Public Module TestHelpers
                     ready.Set()
                     Application.Run()
                 End Sub)
-            thread.IsBackground = True
-            thread.Start()
+            pumpThread.IsBackground = True
+            pumpThread.Start()
             ready.WaitOne()
         End If
         Dim failure As Exception = Nothing
