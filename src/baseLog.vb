@@ -135,6 +135,8 @@ ErrHandler:
         Catch e As SqlServerCe.SqlCeException
             MsgBox(e.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Pull SQL data module")
             ShowErrors(e)
+            'no half-made eLog.sdf: the next start says it is missing and offers the pull again
+            System.IO.File.Delete("\Program Files\eLog\eLog.sdf")
         Finally
             rda.Dispose()
         End Try
