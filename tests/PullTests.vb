@@ -34,12 +34,18 @@ Public Class PullTests
                f.lstView.Items(0).Selected = True
                f.txtReg.Text = "G-PULD"
                Press(f.btnUpdate)
+               Assert.Equal("G-PULD", Scalar("SELECT strRegn FROM tblLogtxt"))
+               Assert.Equal(3L, Scalar("SELECT COUNT(*) FROM pragma_foreign_key_list('tblLogtxt')"))
+               ' the admin screen's button, shown for this owner, pulls the server's logbook again
                Dim admin As frmAdmin = Open(Of frmAdmin)()
-               Assert.True(admin.btnSQL.Visible)
+               Answer("Yes", "OK", "OK")
+               Press(admin.btnSQL)
+               Assert.Equal("Pat Morgan", admin.txtOwner.Text)
+               admin.Close()
            End Sub)
         Assert.Equal("eLog pull: eLog data pull operation completed succesfully.", Seen(3))
-        Assert.Equal("G-PULD", Scalar("SELECT strRegn FROM tblLogtxt"))
-        Assert.Equal(3L, Scalar("SELECT COUNT(*) FROM pragma_foreign_key_list('tblLogtxt')"))
+        Assert.Equal("eLog pull: eLog data pull operation completed succesfully.", Seen.Last())
+        Assert.Equal("G-PULL", Scalar("SELECT strRegn FROM tblLogtxt"))
     End Sub
 
     <Fact>
