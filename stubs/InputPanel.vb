@@ -3,8 +3,6 @@
 Namespace Microsoft.WindowsCE.Forms
 
     Public Class InputPanel
-        Inherits System.ComponentModel.Component
-
         Public Property Enabled As Boolean
     End Class
 

@@ -178,7 +178,6 @@ Namespace System.Data.SqlServerCe
     End Class
 
     Public Class SqlCeConnection
-        Implements IDisposable
 
         Private ReadOnly _path As String
         Friend Inner As SqliteConnection
@@ -208,10 +207,6 @@ Namespace System.Data.SqlServerCe
             Inner.Dispose()
             Inner = Nothing
         End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
-        End Sub
     End Class
 
     Public Class SqlCeParameter
@@ -234,7 +229,6 @@ Namespace System.Data.SqlServerCe
     End Class
 
     Public Class SqlCeCommand
-        Implements IDisposable
 
         Private ReadOnly _sql As String
         Private ReadOnly _connection As SqlCeConnection
@@ -290,13 +284,9 @@ Namespace System.Data.SqlServerCe
                 Throw Fail(ex)
             End Try
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
     Public Class SqlCeDataReader
-        Implements IDisposable
 
         Private ReadOnly _reader As SqliteDataReader
 
@@ -325,14 +315,9 @@ Namespace System.Data.SqlServerCe
         Public Sub Close()
             _reader.Close()
         End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
-        End Sub
     End Class
 
     Public Class SqlCeDataAdapter
-        Implements IDisposable
 
         Friend ReadOnly Inner As SqliteDataAdapter
 
@@ -355,10 +340,6 @@ Namespace System.Data.SqlServerCe
                 Throw Fail(ex)
             End Try
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Inner.Dispose()
-        End Sub
     End Class
 
     Public Class SqlCeCommandBuilder
