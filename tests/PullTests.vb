@@ -43,7 +43,7 @@ Public Class PullTests
                Assert.Equal("Pat Morgan", admin.txtOwner.Text)
                admin.Close()
            End Sub)
-        Assert.Equal("eLog pull: eLog data pull operation completed succesfully.", Seen(3))
+        Assert.Equal(2, Seen.Where(Function(s) s = "eLog pull: eLog data pull operation completed succesfully.").Count())
         Assert.Equal("eLog pull: eLog data pull operation completed succesfully.", Seen.Last())
         Assert.Equal("G-PULL", Scalar("SELECT strRegn FROM tblLogtxt"))
     End Sub
@@ -62,15 +62,16 @@ Public Class PullTests
                Pump()
                Assert.True(main.btnSQL.Visible)
                ' back on the main window: no logbook yet, so it says so again and keeps the button
+               Dim before As Integer = Seen.Count
                Dim other As New Form
                other.Show()
                Pump()
                other.Close()
-               Pump(Function() Seen.Count > 6, 5)
+               Pump(Function() Seen.Count > before, 5)
                Assert.True(main.btnSQL.Visible)
            End Sub)
         Assert.Equal("Could not connect to DB: Could not find eLog.sdf.", Seen.Last())
-        Assert.StartsWith("Pull SQL data module: A request to send data to the computer running IIS has failed.", Seen(4))
-        Assert.StartsWith("SQL Server CE error: Native error: ", Seen(5))
+        Dim failed As Integer = Seen.FindIndex(Function(s) s.StartsWith("Pull SQL data module: A request to send data to the computer running IIS has failed."))
+        Assert.InRange(failed, 0, Seen.FindIndex(Function(s) s.StartsWith("SQL Server CE error: Native error: ")))
     End Sub
 End Class

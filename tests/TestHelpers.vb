@@ -53,7 +53,7 @@ Public Module TestHelpers
 
     ''' <summary>
     ''' Queues the answers to the next dialogs: a button's text, or an Action(Of Form) that fills
-    ''' the dialog and closes it. A dialog with no answer queued gets OK.
+    ''' the dialog and closes it. A dialog with no answer queued, or without the queued button, gets OK.
     ''' </summary>
     Sub Answer(ByVal ParamArray replies() As Object)
         For Each reply As Object In replies
@@ -67,7 +67,10 @@ Public Module TestHelpers
                 Dim text As String = String.Join(" ", f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly) _
                     .Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(f))).Where(Function(s) s <> ""))
                 Seen.Add(f.Text & ": " & text)
-                Dim reply As Object = If(answers.Count > 0, answers.Dequeue(), "OK")
+                ' A message the window manager's timing adds (frmMain's Activated) gets OK and leaves the queued button.
+                Dim reply As Object = "OK"
+                If answers.Count > 0 AndAlso (TypeOf answers.Peek() IsNot String OrElse
+                    Find(Of Button)(f).Any(Function(b) b.Text.Replace("&", "") = CStr(answers.Peek()))) Then reply = answers.Dequeue()
                 ' Answered after this tick, so that a dialog the answer opens gets its own tick.
                 Dim dialog As Form = f
                 If TypeOf reply Is String Then
