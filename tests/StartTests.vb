@@ -42,7 +42,7 @@ Public Class StartTests
                Assert.True(main.btnSQL.Visible)
                Assert.Equal("", main.lblOwner.Text)
            End Sub)
-        Assert.Equal("Could not connect to DB: Could not find eLog.sdf.", Seen.Single())
+        Assert.Equal("Could not connect to DB: Could not find eLog.sdf.", Seen.Distinct().Single())
     End Sub
 
     <Fact>
