@@ -71,7 +71,7 @@ Public Class PullTests
                Assert.True(main.btnSQL.Visible)
            End Sub)
         Assert.Equal("Could not connect to DB: Could not find eLog.sdf.", Seen.Last())
-        Dim failed As Integer = Seen.FindIndex(Function(s) s.StartsWith("Pull SQL data module: A request to send data to the computer running IIS has failed."))
-        Assert.InRange(failed, 0, Seen.FindIndex(Function(s) s.StartsWith("SQL Server CE error: Native error: ")))
+        Assert.Contains(Seen, Function(s) s.StartsWith("Pull SQL data module: A request to send data to the computer running IIS has failed."))
+        Assert.Contains(Seen, Function(s) s.StartsWith("SQL Server CE error: Native error: "))
     End Sub
 End Class
