@@ -189,7 +189,7 @@ Public Class frmLog
                 For Each field As String In fields
                     sql &= field & " = @" & field & ", "
                 Next
-                sql = Strings.Left(sql, Len(sql) - 2) & " WHERE (ID = " & CStr(lngID) & ")"
+                sql = Strings.Left(sql, Len(sql) - 2) & " WHERE (ID = @ID)"
             End If
             cmd = New SqlCeCommand(sql, cn)
             cmd.Parameters.Add(New SqlCeParameter("@ID", lngID))
