@@ -95,10 +95,15 @@ Namespace System.Data.SqlServerCe
         End Function
 
         Function StoredDate(ByVal value As String) As String
+            Dim stored As String = DateText(value)
+            If stored Is Nothing Then Throw New SqlCeException("The date is not valid: " & value)
+            Return stored
+        End Function
+
+        ''' <summary>The date as SQLite stores it, Nothing when the text is no date.</summary>
+        Function DateText(ByVal value As String) As String
             Dim d As DateTime
-            If Not DateTime.TryParse(value, CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then
-                Throw New SqlCeException("The date is not valid: " & value)
-            End If
+            If Not DateTime.TryParse(value, CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then Return Nothing
             Return d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
         End Function
 
@@ -167,13 +172,10 @@ Namespace System.Data.SqlServerCe
         Inherits SqliteFunction
 
         Public Overrides Function Invoke(ByVal args() As Object) As Object
-            Dim value As Object = args(0)
-            If value Is Nothing OrElse TypeOf value Is DBNull Then Return DBNull.Value
-            Dim d As DateTime
-            If TypeOf value Is String AndAlso DateTime.TryParse(CStr(value), CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then
-                Return d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
-            End If
-            Return DBNull.Value
+            Dim stored As String = Nothing
+            If TypeOf args(0) Is String Then stored = DateText(CStr(args(0)))
+            If stored Is Nothing Then Return DBNull.Value
+            Return stored
         End Function
     End Class
 
