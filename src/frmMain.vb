@@ -25,7 +25,7 @@ Public Class frmMain
 #End Region
 
     Private Sub frmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        ' Activated fires again each time a dialog opened from this menu closes, so the connection
+        ' Each button below raises Activated again when its dialog closes, so the connection
         ' check and the labels rerun after every child screen.
         If cnValid = False Then
             Start_eLog()
@@ -74,30 +74,37 @@ Public Class frmMain
     Private Sub btnAdmin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdmin.Click
         Dim frmAd As New frmAdmin
         frmAd.ShowDialog()
+        OnActivated(EventArgs.Empty)
     End Sub
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Dim frmL As New frmLog
         frmL.ShowDialog()
+        OnActivated(EventArgs.Empty)
     End Sub
     Private Sub btnAircraft_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAircraft.Click
         Dim frmA As New frmAircraft
         frmA.ShowDialog()
+        OnActivated(EventArgs.Empty)
     End Sub
     Private Sub btnCommanders_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCommanders.Click
         Dim frmC As New frmCommanders
         frmC.ShowDialog()
+        OnActivated(EventArgs.Empty)
     End Sub
     Private Sub btnCoP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCoP.Click
         Dim frmCP As New frmCoPilots
         frmCP.ShowDialog()
+        OnActivated(EventArgs.Empty)
     End Sub
     Private Sub btnBIF_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBIF.Click
         Dim frmB As New frmBIF
         frmB.ShowDialog()
+        OnActivated(EventArgs.Empty)
     End Sub
     Private Sub btnSummary_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSummary.Click
         Dim frmS As New frmSummary
         frmS.ShowDialog()
+        OnActivated(EventArgs.Empty)
     End Sub
     ''' <summary>
     ''' Shows owner and totals while the connection is valid; otherwise shows the SQL button and

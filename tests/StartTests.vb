@@ -15,9 +15,16 @@ Public Class StartTests
                main.Hide()
                main = StartMain()
                Assert.Equal("<User undefined>", main.lblOwner.Text)
+               ' the owner set on the admin screen shows as soon as it closes
+               Answer(New Action(Of Form)(Sub(d)
+                                              DirectCast(d, frmAdmin).txtOwner.Text = "Kim Test"
+                                              d.Close()
+                                          End Sub))
+               Press(main.btnAdmin)
+               Assert.Equal("Kim Test", main.lblOwner.Text)
            End Sub)
         Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM sqlite_master WHERE name = 'tblRoute'"))
-        Assert.Empty(Seen)
+        Assert.Single(Seen)
     End Sub
 
     <Fact>
