@@ -143,7 +143,7 @@ Public Class frmAircraft
         ' keeps its previous contents.
         count = RowCount(cmd)
         If count = 0 Then
-            lstView.Clear()
+            lstView.Items.Clear()
             MsgBox("No records could be found", MsgBoxStyle.Critical, _
                    "No data")
             Return False
@@ -192,6 +192,7 @@ Public Class frmAircraft
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         If UpdateDB() Then
+            txtOrgReg.Text = txtReg.Text
             MsgBox("Aircraft record updated", MsgBoxStyle.Information, _
                    "Succesful update")
             btnUpdate.Visible = False
@@ -313,7 +314,7 @@ Public Class frmAircraft
         sql = "SELECT tblAircraft.blnMulti, tblAircraft.strreg FROM tblAircraft " & _
               "WHERE tblAircraft.strReg = @reg"
         Cmd = New SqlCeCommand(sql, cn)
-        Cmd.Parameters.Add(New SqlCeParameter("@reg", txtReg.Text))
+        Cmd.Parameters.Add(New SqlCeParameter("@reg", txtOrgReg.Text))
         ' ExecuteScalar returns the first column of the first row, which is blnMulti. If no row
         ' matches, the result is Nothing and ToString raises an error, which ends in l2.
         multi = CBool(Trim(Cmd.ExecuteScalar.ToString))

@@ -22,6 +22,8 @@ Public Class AircraftTests
                f.cmbEngine.Text = "Piston"
                f.chkRetract.CheckState = CheckState.Checked
                Press(f.btnUpdate)
+               f.txtType.Text = "C172S"
+               Press(f.btnUpdate)
                f.tbCntrl.SelectedIndex = 1
                Assert.Equal({"G-NEWA"}, Listed(f.lstView))
                f.lstView.Items(0).Selected = True
@@ -33,9 +35,10 @@ Public Class AircraftTests
                Assert.Empty(Listed(f.lstView))
                Press(f.btnAll)
                Assert.Equal({"G-NEWA"}, Listed(f.lstView))
+               Assert.Equal(3, f.lstView.Columns.Count)
            End Sub)
-        Assert.Equal({"Succesful update: Aircraft record updated", "Succesful update: Aircraft record updated", "No data: No records could be found"}, Seen)
-        Assert.Equal("Cessna|C172|1|1", Convert.ToString(Scalar("SELECT strMake || '|' || strType || '|' || blnRetract || '|' || blnArchive FROM tblAircraft")))
+        Assert.Equal({"Succesful update: Aircraft record updated", "Succesful update: Aircraft record updated", "Succesful update: Aircraft record updated", "No data: No records could be found"}, Seen)
+        Assert.Equal("Cessna|C172S|1|1", Convert.ToString(Scalar("SELECT strMake || '|' || strType || '|' || blnRetract || '|' || blnArchive FROM tblAircraft")))
     End Sub
 
     <Fact>
@@ -66,14 +69,15 @@ Public Class AircraftTests
         Ui(Sub()
                Dim f As frmAircraft = Open(Of frmAircraft)()
                Pick(f, "G-SING")
+               f.txtReg.Text = "G-MULT"
                f.chkMulti.CheckState = CheckState.Checked
                Press(f.btnUpdate)
                Assert.Equal("1|2|0|0", Convert.ToString(Scalar("SELECT printf('%g|%g|%g|%g', P1_day_ME, Dual_night_ME, P1_day_SE, Dual_night_SE) FROM tblLogtxt WHERE ID = 1")))
-               Pick(f, "G-SING")
+               Pick(f, "G-MULT")
                f.chkMulti.CheckState = CheckState.Unchecked
                Press(f.btnUpdate)
            End Sub)
         Assert.Equal("1|2|0|0", Convert.ToString(Scalar("SELECT printf('%g|%g|%g|%g', P1_day_SE, Dual_night_SE, P1_day_ME, Dual_night_ME) FROM tblLogtxt WHERE ID = 1")))
-        Assert.Equal(False, Scalar("SELECT blnMulti FROM tblAircraft WHERE strReg = 'G-SING'"))
+        Assert.Equal(False, Scalar("SELECT blnMulti FROM tblAircraft WHERE strReg = 'G-MULT'"))
     End Sub
 End Class
