@@ -211,6 +211,7 @@ Partial Public Class frmCoPilots
         ' An empty name aborts the save.
         If txtName.Text = "" Then Exit Sub
         If UpdateDB() Then
+            txtOrgName.Text = txtName.Text
             MsgBox("Co Pilot details updated.", MsgBoxStyle.Information, "CoPilot update")
         End If
         btnUpdate.Visible = False
@@ -236,8 +237,7 @@ Partial Public Class frmCoPilots
                 sql = "UPDATE tblCoPilots SET strName = N'" & existName & "', strPhone = N'" & Replace(txtTel.Text, "'", "''") & "', strNotes = N'" & Replace(txtNotes.Text, "'", "''") & "', " & "blnArchive = " & arch & " WHERE (strName = N'" & Replace(orgName, "'", "''") & "')"
                 rows = sqlDB(sql)
             End If
-            ' Returns True whenever no exception was raised, including when no row matched.
-            Return True
+            Return rows > 0
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

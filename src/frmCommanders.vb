@@ -236,6 +236,7 @@ Public Class frmCommanders
         End If
 
         If UpdateDB() Then
+            txtOrgName.Text = txtName.Text
             MsgBox("Commander details updated.", MsgBoxStyle.Information, "Commander update")
         End If
 

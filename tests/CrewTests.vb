@@ -18,11 +18,18 @@ Public Class CrewTests
         Click(f, "Update")
         name.Text = "B Brown"
         Click(f, "Update")
+        ' a second B Brown is refused
+        pick(used)
+        Click(f, "New")
+        name.Text = "B Brown"
+        Click(f, "Update")
         tab.SelectedIndex = 1
         Assert.Equal({"B Brown", used, "Self"}.OrderBy(Function(n) n), list.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
         ' rename the one the entry names: the entry follows
         pick(used)
         name.Text = "Z Zed"
+        Click(f, "Update")
+        Ctl(Of TextBox)(f, "txtNotes").Text = "renamed"
         Click(f, "Update")
         ' archive: gone from the active list, still in All
         pick("B Brown")
@@ -38,6 +45,7 @@ Public Class CrewTests
         Click(f, "Delete")
         pick("B Brown")
         Click(f, "Delete")
+        Assert.Equal(4, Seen.Where(Function(m) m.EndsWith("details updated.")).Count())
     End Sub
 
     <Fact>
@@ -46,7 +54,7 @@ Public Class CrewTests
         Seed()
         Ui(Sub() Run(Open(Of frmCommanders)(), "J Smith"))
         Assert.Equal("Z Zed", Scalar("SELECT strCommander FROM tblLogtxt WHERE ID = 1"))
-        Assert.Equal("Self,Z Zed", Scalar("SELECT group_concat(strName) FROM (SELECT strName FROM tblCommanders ORDER BY strName)"))
+        Assert.Equal("Self,Z Zed renamed", Scalar("SELECT group_concat(strName || ifnull(' ' || strNotes, '')) FROM (SELECT strName, strNotes FROM tblCommanders ORDER BY strName)"))
         Assert.Contains("FOREIGN KEY constraint failed", String.Join(" ", Seen))
         Assert.Equal("Deleted: Commander deleted", Seen.Last())
     End Sub
@@ -57,7 +65,7 @@ Public Class CrewTests
         Seed()
         Ui(Sub() Run(Open(Of frmCoPilots)(), "A Jones"))
         Assert.Equal("Z Zed", Scalar("SELECT strCoPilot FROM tblLogtxt WHERE ID = 1"))
-        Assert.Equal("Self,Z Zed", Scalar("SELECT group_concat(strName) FROM (SELECT strName FROM tblCoPilots ORDER BY strName)"))
+        Assert.Equal("Self,Z Zed renamed", Scalar("SELECT group_concat(strName || ifnull(' ' || strNotes, '')) FROM (SELECT strName, strNotes FROM tblCoPilots ORDER BY strName)"))
         Assert.Contains("FOREIGN KEY constraint failed", String.Join(" ", Seen))
         Assert.Equal("Deleted: Co Pilot deleted", Seen.Last())
     End Sub
