@@ -86,8 +86,11 @@ ErrHandler:
         Dim NavDB As String = InputBox("Enter the name of the SQL database:", "SQL server import", "NavDB")
         basIBgeneral.createDB("\Program Files\eLog\eLog.sdf")
 
-        'Requires SQL Server 2000 SP3a
-        Dim SqlString As String = "Provider=sqloledb; Data Source=rdaserver.example;Initial Catalog=" & NavDB & ";User Id=sa;Password="
+        'Requires SQL Server 2000 SP3a; the builder quotes the typed name, so it stays one value
+        Dim csb As New Common.DbConnectionStringBuilder()
+        csb.ConnectionString = "Provider=sqloledb; Data Source=rdaserver.example;User Id=sa;Password="
+        csb("Initial Catalog") = NavDB
+        Dim SqlString As String = csb.ConnectionString
 
         Dim InternetUrl As String = "http://rdaserver.example/sqlce/sscesa20.dll"
         Dim rda As SqlServerCe.SqlCeRemoteDataAccess
@@ -855,7 +858,7 @@ FoundField:
                 MsgBox(ex.Message)
             End Try
 
-            RS.Close()
+            If Not RS Is Nothing Then RS.Close()
             RS = Nothing
 
             BI_summed = True
@@ -884,7 +887,7 @@ FoundField:
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Check Hrs:min or not module")
         Finally
-            RS.Close()
+            If Not RS Is Nothing Then RS.Close()
             cmd = Nothing
         End Try
 
@@ -935,7 +938,8 @@ FoundField:
         If Left(Right(strInput, 2), 1) = "." Then intPos = 1
         If Left(Right(strInput, 3), 1) = "-" Then intPos = 2
         If Left(Right(strInput, 2), 1) = "-" Then intPos = 1
-        If intPos = 0 Then MsgBox("Format error")
+        'no separator: whole hours
+        If intPos = 0 Then MsgBox("Format error") : Mh = CInt(strInput) : Exit Function
         intHrs = CInt(Left(strInput, intLen - intPos - 1))
         intMin = CInt(Right(strInput, intPos))
         If intMin = 0 Then dblMin_encoded = 0

@@ -57,10 +57,11 @@ Public Class frmAdmin
         End If
 
         ' An empty value defaults to 30 and anything above 180 is capped at 180. A non-numeric
-        ' value throws here.
+        ' value is invalid data, like an empty owner.
         If txtSumDays.Text = "" Then
             txtSumDays.Text = 30
         End If
+        If Not IsNumeric(txtSumDays.Text) Then Exit Function
         If CType(txtSumDays.Text, Double) > 180 Then
 
             MsgBox("You cannot go back for more than 180 Days.", MsgBoxStyle.Critical, "Too many records")
@@ -137,8 +138,8 @@ Public Class frmAdmin
             txtOwner.Text = Trim((admRead("strOwner")))
             cmbProfile.Text = Trim(admRead("strProfile"))
             txtSumDays.Text = CInt(admRead("intSumDays"))
-            ' This only ever checks the box. It starts unchecked from the designer.
-            If admRead("blnHrsMin") = True Then chkHrsMin.Checked = True
+            ' The box follows the stored setting, also when the form is reloaded after a pull.
+            chkHrsMin.Checked = CBool(admRead("blnHrsMin"))
             ' A stored 0 means no unique number has been saved yet. A random one is shown
             ' instead, and it can differ on each open until UpdateDB saves it.
             If admRead("lngUnique") = 0 Then
@@ -157,6 +158,7 @@ Public Class frmAdmin
                 lblUnique.Visible = False
                 lblCode.Visible = False
             End If
+            admRead.Close()
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Get admin module")
@@ -391,6 +393,7 @@ SixthTime:
                 Dim test As Date = CDate(strDate)
             Catch
                 MsgBox("There is an error in the data format in the eLog.txt file.", MsgBoxStyle.Critical, "Date format error")
+                sr.Close()
                 Exit Function
             End Try
             ' Only lines dated on or after the import date are counted for import.
@@ -438,6 +441,7 @@ InaccessibleHere:
         ' confirms both passes stayed in step.
         If strTest <> "[eLog_Commanders]" Then
             MsgBox("There is a formatting error in the eLog.txt file", MsgBoxStyle.Critical, "txt Format error.")
+            sr.Close()
             ImportData = False
             Exit Function
         End If
@@ -449,6 +453,7 @@ InaccessibleHere:
         strTest = sr.ReadLine
         If strTest <> "[eLog_CoPilots]" Then
             MsgBox("There is a formatting error in the eLog.txt file", MsgBoxStyle.Critical, "txt Format error.")
+            sr.Close()
             ImportData = False
             Exit Function
         End If
@@ -459,6 +464,7 @@ InaccessibleHere:
         strTest = sr.ReadLine
         If strTest <> "[eLog_BIF]" Then
             MsgBox("There is a formatting error in the eLog.txt file", MsgBoxStyle.Critical, "txt Format error.")
+            sr.Close()
             ImportData = False
             Exit Function
         End If
@@ -469,6 +475,7 @@ InaccessibleHere:
         strTest = sr.ReadLine
         If strTest <> "[eLog_Logtxt]" Then
             MsgBox("There is a formatting error in the eLog.txt file", MsgBoxStyle.Critical, "txt Format error.")
+            sr.Close()
             ImportData = False
             Exit Function
         End If
@@ -680,8 +687,10 @@ InaccessibleHere:
         cmdLogBook = Nothing
         rowLog = Nothing
         Try
-            ' All added rows are sent in this one Update call.
+            ' All added rows are sent in this one Update call. Only when it succeeds is the
+            ' import reported as done.
             daLog.Update(ds, "tblLogtxt")
+            ImportData = True
         Catch ex As SqlCeException
             ShowErrors(ex)
         End Try
@@ -689,8 +698,7 @@ InaccessibleHere:
         ds = Nothing
         HouseKeeping() 'This is just to come back to summary FTs that got lost .eg. IFR
         BI_HouseKeeping()
-        MsgBox("Logbook data imported successfully.", MsgBoxStyle.Information, "eLog data import")
-        ImportData = True
+        If ImportData Then MsgBox("Logbook data imported successfully.", MsgBoxStyle.Information, "eLog data import")
         Exit Function
 
 DataError:

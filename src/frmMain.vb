@@ -136,8 +136,9 @@ Public Class frmMain
                 sql = "SELECT Sum(tblLogtxt.FltTime) AS SumOfFltTime FROM tblLogtxt"
                 cmd = New SqlCeCommand(sql, cn)
                 ' The flight time total is rounded before the starting summary is added, e.g.
-                ' 12.34 becomes 12.3.
-                sum = Math.Round(CDbl(cmd.ExecuteScalar.ToString), 1)
+                ' 12.34 becomes 12.3. Entries with no flight time at all sum to NULL, which counts as 0.
+                Dim fltSum As Object = cmd.ExecuteScalar
+                If Not IsDBNull(fltSum) Then sum = Math.Round(CDbl(fltSum.ToString), 1)
                 cmd = Nothing
 
                 'Add the initial bring in summary because it is the start summary, not a flight

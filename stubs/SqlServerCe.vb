@@ -402,10 +402,11 @@ Namespace System.Data.SqlServerCe
         End Sub
 
         Public Sub Pull(ByVal localTableName As String, ByVal sqlSelectString As String, ByVal oleDBConnectionString As String, ByVal trackOption As RdaTrackOption)
-            Dim catalog As Match = Regex.Match(oleDBConnectionString, "Initial Catalog\s*=\s*([^;]*)", RegexOptions.IgnoreCase)
+            Dim builder As New Common.DbConnectionStringBuilder() With {.ConnectionString = oleDBConnectionString}
+            Dim catalog As Object = Nothing
             Dim folder As String = Environment.GetEnvironmentVariable("ELOG_RDA_SERVER")
             Dim serverFile As String = Nothing
-            If catalog.Success AndAlso Not String.IsNullOrEmpty(folder) Then serverFile = Path.Combine(folder, catalog.Groups(1).Value.Trim() & ".sdf")
+            If builder.TryGetValue("Initial Catalog", catalog) AndAlso Not String.IsNullOrEmpty(folder) Then serverFile = Path.Combine(folder, CStr(catalog).Trim() & ".sdf")
             If serverFile Is Nothing OrElse Not File.Exists(serverFile) Then
                 Throw New SqlCeException("A request to send data to the computer running IIS has failed. [ " & InternetUrl & " ]")
             End If

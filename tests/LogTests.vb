@@ -91,6 +91,8 @@ Public Class LogTests
                Dim f As frmLog = Open(Of frmLog)()
                Fill(f, "G-SING", "P1", "1:30", "0:45")
                f.txtIFR.Text = "0:15"
+               ' whole hours, with no separator: a warning, then taken as hours
+               f.txtSim.Text = "2"
                Press(f.btnUpdate)
                f.tbCntrl.SelectedIndex = 3
                f.lstView.Items(0).Selected = True
@@ -98,7 +100,8 @@ Public Class LogTests
                Assert.Equal("0:45", f.txtNight.Text)
                Assert.Equal("0:15", f.txtIFR.Text)
            End Sub)
-        Assert.Equal("2.25|1.5|0.75|0.25", Row(1, "FltTime,P1_day_SE,P1_night_SE,IFR"))
+        Assert.Equal("2.25|1.5|0.75|0.25|2", Row(1, "FltTime,P1_day_SE,P1_night_SE,IFR,Simulator"))
+        Assert.Equal({"eLog: Format error", "Succesful update: Log entry updated"}, Seen)
     End Sub
 
     <Fact>

@@ -31,12 +31,21 @@ Public Class StartTests
     Public Sub TotalsCountEntriesAndStartingSummary()
         Fresh(registered:=True)
         Exec("INSERT INTO tblAircraft VALUES ('G-ABCD', 'Piper', 'PA28', 'Landplane', 'Piston', 0, 0, 0, 0);" &
-             "INSERT INTO tblLogtxt (ID, datDate, strRegn, strCapacity, strCommander, FltTime, P1_day_SE, blnPending) VALUES (1, '2026-12-01 00:00:00', 'G-ABCD', 'P1', 'Self', 1.5, 1.5, 0);" &
-             "INSERT INTO tblLogtxt (ID, datDate, strRegn, strCapacity, strCommander, FltTime, P1_day_SE, blnPending) VALUES (2, '2026-12-02 00:00:00', 'G-ABCD', 'P1', 'Self', 2, 2, 0);" &
+             "INSERT INTO tblLogtxt (ID, datDate, strRegn, strCapacity, strCommander, blnPending) VALUES (3, '2026-12-03 00:00:00', 'G-ABCD', 'P1', 'Self', 1);" &
              "INSERT INTO tblBIF (intReg, datDate, strType, strClass, blnMulti, strEngine, blnRetract, blnTailwheel, BI_P1_day_SE, BI_Dual_day_ME) VALUES (1, '2020-01-01 00:00:00', 'C152', 'Landplane', 0, 'Piston', 0, 0, 100, 20.5)")
         Ui(Sub()
+               ' a pending entry with no flight time yet adds nothing
                Dim main As frmMain = StartMain()
-               Assert.Equal("124 hrs / 2 records", main.lblSummary1.Text)
+               Assert.Equal("120.5 hrs / 1 records", main.lblSummary1.Text)
+               cn.Close()
+               cnValid = False
+               main.Hide()
+           End Sub)
+        Exec("INSERT INTO tblLogtxt (ID, datDate, strRegn, strCapacity, strCommander, FltTime, P1_day_SE, blnPending) VALUES (1, '2026-12-01 00:00:00', 'G-ABCD', 'P1', 'Self', 1.5, 1.5, 0);" &
+             "INSERT INTO tblLogtxt (ID, datDate, strRegn, strCapacity, strCommander, FltTime, P1_day_SE, blnPending) VALUES (2, '2026-12-02 00:00:00', 'G-ABCD', 'P1', 'Self', 2, 2, 0)")
+        Ui(Sub()
+               Dim main As frmMain = StartMain()
+               Assert.Equal("124 hrs / 3 records", main.lblSummary1.Text)
                Assert.False(main.lblRegistered.Visible)
            End Sub)
     End Sub
