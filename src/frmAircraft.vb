@@ -126,6 +126,8 @@ Public Class frmAircraft
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, _
                    "Fill in controls module")
+        Finally
+            If Not rdr Is Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -144,6 +146,7 @@ Public Class frmAircraft
         count = RowCount(cmd)
         If count = 0 Then
             lstView.Items.Clear()
+            lblRecords.Text = CStr(count) & " Records."
             MsgBox("No records could be found", MsgBoxStyle.Critical, _
                    "No data")
             Return False

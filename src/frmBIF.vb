@@ -97,6 +97,7 @@ Public Class frmBIF
         ' before.
         If numRows = 0 Then
             lstView.Clear()
+            lblRecords.Text = CStr(numRows) & " Records."
             MsgBox("No matching records could be found", 16, "No data")
             Return False
         End If
@@ -315,6 +316,7 @@ Public Class frmBIF
         If sqlDB(sql) > 0 Then MsgBox("Initial entry deleted", 64, "Deleted")
 
         sql = "DELETE  FROM tblAircraft WHERE(strReg = N'" & SqlText(txtReg.Text) & "')"
+        sqlDB(sql)
         ClearControls()
         tbCntrl.Focus()
         btnDelete.Visible = False
@@ -374,11 +376,9 @@ Public Class frmBIF
         Else
             intReg = CInt(txtReg.Text)
         End If
-        ' This conversion sits outside the Try, so date text that CDate cannot read raises to the
-        ' button handler instead of the message box below.
-        Dim dtbDate As Date = CDate(txtDate.Text)
-
         Try
+            ' Date text that CDate cannot read ends in the message box below.
+            Dim dtbDate As Date = CDate(txtDate.Text)
             If chkMulti.Checked Then
                 intMulti = 1
             End If
@@ -465,10 +465,12 @@ Public Class frmBIF
                 'creates new entry in aircraft table for new initial table entry
                 sql = " INSERT INTO tblAircraft (strReg, strMake, strType, strClass, strEngine, blnMulti, blnRetract, blnTailwheel, blnArchive) " & _
                 "VALUES (N'" & intReg & "', N'None', N'" & SqlText(txtType.Text) & "', N'" & SqlText(cmbClass.Text) & "', N'" & SqlText(cmbEngine.Text) & "', " & intMulti & ", " & intRetract & ", " & intTailwheel & ", 1)"
+                sqlDB(sql)
             Else 'Update the tblBIF and tblAircraft tables
                 sql = "UPDATE tblBIF SET intreg = " & intReg & ", datDate = N'" & SqlText(txtDate.Text) & "', strType = N'" & SqlText(txtType.Text) & "', strClass = N'" & SqlText(cmbClass.Text) & "', blnMulti = " & intMulti & ", strEngine = N'" & SqlText(cmbEngine.Text) & "', blnRetract = " & intRetract & ", blnTailwheel = " & intTailwheel & ",BI_P1_day_SE = " & C_P1_Day_SE & ", BI_Dual_day_SE = " & C_Dual_Day_SE & ", BI_P1_night_SE = " & C_P1_Night_SE & ", BI_Dual_night_SE = " & C_Dual_Night_SE & ", BI_P1_day_ME = " & C_P1_Day & ", BI_P2_day_ME = " & C_P2_Day & ", BI_P3_day_ME = " & C_P3_Day & ", BI_Dual_day_ME = " & C_Dual_Day & ", BI_P1_Night_ME = " & C_P1_Night & ", BI_P2_Night_ME = " & C_P2_Night & ", BI_P3_Night_ME = " & C_P3_Night & ", BI_Dual_Night_ME = " & C_Dual_Night & ", BI_Simulator = " & C_sim & ", BI_IFR = " & C_IFR & ", BI_Instructor = " & C_instruct & " WHERE (intReg =" & intReg & ")"
                 If sqlDB(sql) > 0 Then newEntry = True
                 sql = "UPDATE tblAircraft SET strReg = N'" & SqlText(txtReg.Text) & "', strMake = N'None', strType = N'" & SqlText(txtType.Text) & "', strClass = N'" & SqlText(cmbClass.Text) & "', strEngine = N'" & SqlText(cmbEngine.Text) & "', blnMulti = " & intMulti & ", blnRetract = " & intRetract & ",blnArchive = 1, blnTailwheel = " & intTailwheel & " WHERE (strReg = N'" & SqlText(txtReg.Text) & "')"
+                sqlDB(sql)
             End If
             BI_HouseKeeping()
             ' Clearing after a save also empties txtReg, so a second save from the cleared form
@@ -622,32 +624,34 @@ Public Class frmBIF
                 txtBI_Dual_Night.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Night_SE")), 2))
             End If
 
-            ' The multi-engine columns are read after the single-engine ones into the same boxes.
-            ' Where both are not NULL, the multi-engine value is the one shown.
-            If Not IsDBNull(reader("BI_P1_Day_ME")) Then
-                txtBI_P1_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Day_ME")), 2))
-            End If
-            If Not IsDBNull(reader("BI_P2_Day_ME")) Then
-                txtBI_P2_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P2_Day_ME")), 2))
-            End If
-            If Not IsDBNull(reader("BI_P3_Day_ME")) Then
-                txtBI_P3_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P3_Day_ME")), 2))
-            End If
-            If Not IsDBNull(reader("BI_Dual_Day_ME")) Then
-                txtBI_Dual_Day.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Day_ME")), 2))
-            End If
+            ' The multi-engine columns are read after the single-engine ones into the same boxes,
+            ' for a multi-engine record only, so a single-engine record's zeros there hide nothing.
+            If reader("blnMulti") = True Then
+                If Not IsDBNull(reader("BI_P1_Day_ME")) Then
+                    txtBI_P1_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Day_ME")), 2))
+                End If
+                If Not IsDBNull(reader("BI_P2_Day_ME")) Then
+                    txtBI_P2_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P2_Day_ME")), 2))
+                End If
+                If Not IsDBNull(reader("BI_P3_Day_ME")) Then
+                    txtBI_P3_Day.Text = IBstr(Math.Round(CDbl(reader("BI_P3_Day_ME")), 2))
+                End If
+                If Not IsDBNull(reader("BI_Dual_Day_ME")) Then
+                    txtBI_Dual_Day.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Day_ME")), 2))
+                End If
 
-            If Not IsDBNull(reader("BI_P1_Night_ME")) Then
-                txtBI_P1_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Night_ME")), 2))
-            End If
-            If Not IsDBNull(reader("BI_P2_Night_ME")) Then
-                txtBI_P2_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P2_Night_ME")), 2))
-            End If
-            If Not IsDBNull(reader("BI_P3_Night_ME")) Then
-                txtBI_P3_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P3_Night_ME")), 2))
-            End If
-            If Not IsDBNull(reader("BI_Dual_Night_ME")) Then
-                txtBI_Dual_Night.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Night_ME")), 2))
+                If Not IsDBNull(reader("BI_P1_Night_ME")) Then
+                    txtBI_P1_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P1_Night_ME")), 2))
+                End If
+                If Not IsDBNull(reader("BI_P2_Night_ME")) Then
+                    txtBI_P2_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P2_Night_ME")), 2))
+                End If
+                If Not IsDBNull(reader("BI_P3_Night_ME")) Then
+                    txtBI_P3_Night.Text = IBstr(Math.Round(CDbl(reader("BI_P3_Night_ME")), 2))
+                End If
+                If Not IsDBNull(reader("BI_Dual_Night_ME")) Then
+                    txtBI_Dual_Night.Text = IBstr(Math.Round(CDbl(reader("BI_Dual_Night_ME")), 2))
+                End If
             End If
 
             ' The boxes are only ever set to True here. ClearControls has already set them False.
@@ -735,6 +739,8 @@ Public Class frmBIF
         Catch exp As Exception
             MsgBox(exp.Message, 16, "Fill in controls module")
 
+        Finally
+            If Not reader Is Nothing Then reader.Close()
         End Try
     End Sub
 End Class

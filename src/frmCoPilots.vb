@@ -61,6 +61,7 @@ Partial Public Class frmCoPilots
         ' With no matching rows, the list is emptied and the names in A are left as they were.
         If resp = 0 Then
             lstView.Items.Clear()
+            lblRecords.Text = resp & " Records."
             MsgBox("No records could be found", MsgBoxStyle.Critical, "No data")
             Return False
         End If
@@ -163,6 +164,8 @@ Partial Public Class frmCoPilots
             tbCntrl.SelectedIndex = 0
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Fill in controls module")
+        Finally
+            If Not dr Is Nothing Then dr.Close()
         End Try
     End Sub
 
@@ -192,9 +195,9 @@ Partial Public Class frmCoPilots
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Dim rows As Integer
 
-        ' Matches the name as it is now typed, not the original in txtOrgName. Every row with that
-        ' name is deleted.
-        sql = "DELETE  FROM tblCoPilots WHERE(strName = N'" & Replace(txtName.Text, "'", "''") & "')"
+        ' Matches the original in txtOrgName, so the co-pilot as loaded is deleted even if the
+        ' name box has been edited since.
+        sql = "DELETE  FROM tblCoPilots WHERE(strName = N'" & Replace(txtOrgName.Text, "'", "''") & "')"
         rows = sqlDB(sql)
         If rows > 0 Then
             MsgBox("Co Pilot deleted", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, "Deleted")

@@ -54,9 +54,10 @@ Public Class frmCommanders
 
         countRows = RowCount(cmd)
 
-        ' With no rows the list is emptied but lblRecords keeps its old count.
+        ' With no rows the list is emptied and lblRecords shows the zero count.
         If countRows = 0 Then
             lstView.Items.Clear()
+            lblRecords.Text = CStr(countRows) & " Records."
             MsgBox("No records could be found", MsgBoxStyle.Critical, "No data")
             bindCommanders = False
         Else
@@ -188,6 +189,8 @@ Public Class frmCommanders
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Fill in controls module")
+        Finally
+            If Not rsMain Is Nothing Then rsMain.Close()
         End Try
 
     End Sub
@@ -216,8 +219,8 @@ Public Class frmCommanders
     End Sub
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
-        ' Deletes every row with the name currently in the box, not the one originally loaded.
-        sql = "DELETE  FROM tblCommanders WHERE(strName = N'" & Replace(txtName.Text, "'", "''") & _
+        ' Deletes the commander as loaded, even if the name box has been edited since.
+        sql = "DELETE  FROM tblCommanders WHERE(strName = N'" & Replace(txtOrgName.Text, "'", "''") & _
               "')"
         If sqlDB(sql) > 0 Then
             MsgBox("Commander deleted", MsgBoxStyle.Information, "Deleted")

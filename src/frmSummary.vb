@@ -218,6 +218,8 @@ Public Class frmSummary
             dtr.Close()
             cmd = Nothing
         Catch
+        Finally
+            If Not dtr Is Nothing Then dtr.Close()
         End Try
         ' Brought-in hours from earlier logbooks are added column by column before anything is
         ' displayed, so every box shows the combined figure.

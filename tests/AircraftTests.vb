@@ -33,6 +33,7 @@ Public Class AircraftTests
                f.tbCntrl.SelectedIndex = 1
                Press(f.btnSearch)
                Assert.Empty(Listed(f.lstView))
+               Assert.Equal("0 Records.", f.lblRecords.Text)
                Press(f.btnAll)
                Assert.Equal({"G-NEWA"}, Listed(f.lstView))
                Assert.Equal(3, f.lstView.Columns.Count)

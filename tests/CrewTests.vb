@@ -43,7 +43,9 @@ Public Class CrewTests
         ' delete: refused while an entry names it
         pick("Z Zed")
         Click(f, "Delete")
+        ' the one loaded is deleted, whatever the name box says
         pick("B Brown")
+        name.Text = "Z Zed"
         Click(f, "Delete")
         Assert.Equal(4, Seen.Where(Function(m) m.EndsWith("details updated.")).Count())
     End Sub
