@@ -21,7 +21,7 @@ Partial Class frmAdmin
     Friend WithEvents lblExport As System.Windows.Forms.Label
     Friend WithEvents btnDelete As System.Windows.Forms.Button
     Friend WithEvents btnBackup As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnCompact As System.Windows.Forms.Button
     Friend WithEvents lblCode As System.Windows.Forms.Label
     Friend WithEvents chkHrsMin As System.Windows.Forms.CheckBox
     Friend WithEvents txtUnique As System.Windows.Forms.Label
@@ -43,7 +43,7 @@ Partial Class frmAdmin
         Me.Label3 = New System.Windows.Forms.Label
         Me.btnImport = New System.Windows.Forms.Button
         Me.btnDelete = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnCompact = New System.Windows.Forms.Button
         Me.chkHrsMin = New System.Windows.Forms.CheckBox
         Me.MainMenu1 = New System.Windows.Forms.MainMenu
         Me.SIP = New Microsoft.WindowsCE.Forms.InputPanel
@@ -119,11 +119,11 @@ Partial Class frmAdmin
         Me.btnDelete.Size = New System.Drawing.Size(118, 24)
         Me.btnDelete.Text = "Delete all data"
         '
-        'Button1
+        'btnCompact
         '
-        Me.Button1.Location = New System.Drawing.Point(4, 242)
-        Me.Button1.Size = New System.Drawing.Size(104, 24)
-        Me.Button1.Text = "Compact DB"
+        Me.btnCompact.Location = New System.Drawing.Point(4, 242)
+        Me.btnCompact.Size = New System.Drawing.Size(104, 24)
+        Me.btnCompact.Text = "Compact DB"
         '
         'chkHrsMin
         '
@@ -188,7 +188,7 @@ Partial Class frmAdmin
         Me.Controls.Add(Me.lblCode)
         Me.Controls.Add(Me.txtCode)
         Me.Controls.Add(Me.chkHrsMin)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnCompact)
         Me.Controls.Add(Me.btnDelete)
         Me.Controls.Add(Me.btnImport)
         Me.Controls.Add(Me.txtSumDays)

@@ -17,20 +17,20 @@ Public Class frmAdmin
 
     Private Sub frmAdmin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim sngTempVar As String
+        Dim strOwner As String
         Dim cmdAdm As New SqlCeCommand("SELECT strOwner FROM tblAdmin", cn)
         ' tblAdmin must hold a row, because ToString on an empty scalar result would throw.
-        sngTempVar = cmdAdm.ExecuteScalar.ToString
-        sngTempVar = Trim(sngTempVar)
+        strOwner = cmdAdm.ExecuteScalar.ToString
+        strOwner = Trim(strOwner)
         ' The owner can be edited only while the placeholder value is stored. Once a name is
         ' saved, the field stays locked.
-        If sngTempVar = "<User undefined>" Then
+        If strOwner = "<User undefined>" Then
             txtOwner.Enabled = True
         Else
             txtOwner.Enabled = False
         End If
         ' The server pull button is shown only for one specific stored owner value.
-        If sngTempVar = "Pat Morgan" Then
+        If strOwner = "Pat Morgan" Then
             btnSQL.Visible = True
         Else
             btnSQL.Visible = False
@@ -130,12 +130,10 @@ Public Class frmAdmin
         lngSerial = Julian_days(yearNo, monthNo, dayNo) + 1000000
         Randomize()
         lngSerial = CLng(Rnd() * 10000000) ' Generates 0-10,000,000
-        Dim strTempVar As String
         Try
             admRead = cmdAdmin.ExecuteReader
             admRead.Read()
-            strTempVar = admRead("strOwner")
-            txtOwner.Text = Trim((admRead("strOwner")))
+            txtOwner.Text = Trim(admRead("strOwner"))
             cmbProfile.Text = Trim(admRead("strProfile"))
             txtSumDays.Text = CInt(admRead("intSumDays"))
             ' The box follows the stored setting, also when the form is reloaded after a pull.
@@ -235,7 +233,7 @@ Public Class frmAdmin
                 Exit Sub
             End If
             ' The date is formatted the same way ImportData writes datDate.
-            strDate = CType((frmID.txtDate.Text), Date).ToString("dd MMM yyyy")
+            strDate = CType(frmID.txtDate.Text, Date).ToString("dd MMM yyyy")
         ElseIf frmID.DialogResult = DialogResult.Cancel Then
             Exit Sub
         End If
@@ -282,7 +280,7 @@ Public Class frmAdmin
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnCompact_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCompact.Click
         If CompactDatabase() = True Then MsgBox("Compacted successfully.", MsgBoxStyle.Information, "DB compact")
     End Sub
 
@@ -324,71 +322,71 @@ Public Class frmAdmin
 
 
         Dim sr As New StreamReader(txtFile)
-        Dim strLogTXTfile As String
+        Dim strSection As String
         Dim strTest As String = "Start"
         ' The first pass checks that the section headers appear in order and counts the lines
         ' in each section. Any missing header sends control to DataError with the name of the
         ' section that was being looked for.
         Do Until strTest = Nothing 'Verify all the section headers are there
             strTest = sr.ReadLine
-            If Strings.Left(strTest, 20) = "[elog text data file" Then GoTo NextFour
+            If Strings.Left(strTest, 20) = "[elog text data file" Then GoTo HeaderFound
         Loop
-        strLogTXTfile = "eLog header"
+        strSection = "eLog header"
         GoTo DataError
-NextFour:
+HeaderFound:
         Do Until strTest = Nothing
             strTest = sr.ReadLine
-            If strTest = "[eLog_Aircraft]" Then GoTo NextThree
+            If strTest = "[eLog_Aircraft]" Then GoTo AircraftFound
         Loop
-        strLogTXTfile = "eLog_Aircraft"
+        strSection = "eLog_Aircraft"
         GoTo DataError
-NextThree:
+AircraftFound:
         Do Until strTest = Nothing
             strTest = sr.ReadLine
-            If strTest = "[eLog_Commanders]" Then GoTo SecondEntry
+            If strTest = "[eLog_Commanders]" Then GoTo CommandersFound
 
             ' This counts every line before the next header, blank ones included. The second
             ' pass reads back exactly this many lines, so both passes must see the same file.
             AirCount += 1
         Loop
-        strLogTXTfile = "eLog_Commanders"
+        strSection = "eLog_Commanders"
         GoTo DataError
 
-SecondEntry: 'Head straight for commanders
+CommandersFound: 'Head straight for commanders
         Do Until strTest = Nothing
             strTest = sr.ReadLine
-            If strTest = "[eLog_CoPilots]" Then GoTo ThirdTime
+            If strTest = "[eLog_CoPilots]" Then GoTo CoPilotsFound
 
             CmdCount += 1
         Loop
-        strLogTXTfile = "eLog_CoPilots"
+        strSection = "eLog_CoPilots"
         GoTo DataError
-ThirdTime:
+CoPilotsFound:
         Do Until strTest = Nothing
             strTest = sr.ReadLine
-            If strTest = "[eLog_BIF]" Then GoTo FifthTime
+            If strTest = "[eLog_BIF]" Then GoTo BIFFound
 
             PilCount += 1
         Loop
-        strLogTXTfile = "eLog_BIF"
+        strSection = "eLog_BIF"
         GoTo DataError
-FifthTime:
+BIFFound:
         Do Until strTest = Nothing
             strTest = sr.ReadLine
-            If strTest = "[eLog_Logtxt]" Then GoTo SixthTime
+            If strTest = "[eLog_Logtxt]" Then GoTo LogtxtFound
 
             BIFcount += 1
         Loop
-        strLogTXTfile = "eLog_Logtxt"
+        strSection = "eLog_Logtxt"
         GoTo DataError
 
-SixthTime:
+LogtxtFound:
         ' The [END] line must follow the last entry. Any other line whose second field is not
         ' a date ends the import and returns False.
         Do Until strTest = Nothing 'this pass flies though to find the last Logtxt
             strTest = sr.ReadLine
             Dim strDate As String = GetString(strTest, 2)
-            If strTest = "[END]" Then GoTo InaccessibleHere
+            If strTest = "[END]" Then GoTo EndFound
             Try
                 Dim test As Date = CDate(strDate)
             Catch
@@ -403,17 +401,17 @@ SixthTime:
                 If LogID = 0 Then LogID = GetString(strTest, 1)
                 LogTXTCount += 1
             End If
-            Dim tempVAr As Long
-            tempVAr = GetString(strTest, 1)
+            Dim lngLineID As Long
+            lngLineID = GetString(strTest, 1)
             ' LastID is the highest ID across every Logtxt line, including ones older than the
             ' import date. Imported rows are renumbered after it. For example, with LastID 500
             ' and 3 entries the new IDs are 501, 502 and 503.
-            If tempVAr > LastID Then LastID = tempVAr
+            If lngLineID > LastID Then LastID = lngLineID
         Loop
-        strLogTXTfile = "[END]"
+        strSection = "[END]"
         GoTo DataError
 
-InaccessibleHere:
+EndFound:
         sr.Close()
         sr = Nothing
 
@@ -520,9 +518,9 @@ InaccessibleHere:
         For AirTemp = 1 To AirCount
             strTest = strAirData(AirTemp)
             strRegn = GetString(strTest, 1)
-            strType = GetString(strTest, 2)
+            strType = GetString(strTest, 3)
 
-            Dim strMake As String = GetString(strTest, 3)
+            Dim strMake As String = GetString(strTest, 2)
             Dim strClass As String = GetString(strTest, 4)
             Dim strEngine As String = GetString(strTest, 5)
             Dim blnMulti, blnRetract, blnTailWheel, blnArchive As Integer
@@ -533,7 +531,7 @@ InaccessibleHere:
             strTest = Nothing
             sql = " INSERT INTO tblAircraft " & _
             "(strReg, strMake, strType, strClass, strEngine, blnMulti, blnRetract, blnTailwheel, blnArchive) VALUES " & _
-            "(N'" & strRegn & "', N'" & strType & "', N'" & strMake & "', N'" & strClass & "', N'" & strEngine & "', " & _
+            "(N'" & strRegn & "', N'" & strMake & "', N'" & strType & "', N'" & strClass & "', N'" & strEngine & "', " & _
             CStr(blnMulti) & ", " & CStr(blnRetract) & ", " & CStr(blnTailWheel) & ", " & CStr(blnArchive) & ")"
             ' A failing insert skips only that row, and the loop goes on with the next one.
             Try
@@ -584,21 +582,21 @@ InaccessibleHere:
         Next ' End of co-pilots import
         For AirTemp = 1 To BIFcount
             strTest = strBIFData(AirTemp)
-            Dim strRegister, strDate, Vehicle, Pilot As String
-            Dim intReq, intcc, intTailwheel As Integer
+            Dim strBIFEngine, strDate, strBIFType, strBIFClass As String
+            Dim intMulti, intRetract, intTailwheel As Integer
             Dim dblBI_P1_day_SE, dblBI_Dual_day_SE, dblBI_P1_night_SE, dblBI_Dual_night_SE, dblBI_P1_day_ME, dblBI_P2_day_ME, dblBI_P3_day_ME, dblBI_Dual_day_ME As Double
             Dim dblBI_P1_Night_ME, dblBI_P2_Night_ME, dblBI_P3_Night_ME, dblBI_Dual_Night_ME, dblBI_Simulator, dblBI_IFR, dblBI_Instructor As Double
-            Dim dliLogID As Integer
-            dliLogID = GetString(strTest, 1)
+            Dim intRegID As Integer
+            intRegID = GetString(strTest, 1)
             Dim BIdate As Date
             BIdate = GetString(strTest, 2)
             strDate = BIdate.ToString("dd MMM yyyy")
-            Vehicle = GetString(strTest, 3)
-            Pilot = GetString(strTest, 4)
-            intReq = GetString(strTest, 5)
-            intcc = GetString(strTest, 6)
+            strBIFType = GetString(strTest, 3)
+            strBIFClass = GetString(strTest, 4)
+            intMulti = GetString(strTest, 5)
+            intRetract = GetString(strTest, 6)
             intTailwheel = GetString(strTest, 7)
-            strRegister = GetString(strTest, 8)
+            strBIFEngine = GetString(strTest, 8)
             dblBI_P1_day_SE = GetString(strTest, 9)
             dblBI_P1_night_SE = GetString(strTest, 11)
             dblBI_P1_day_ME = GetString(strTest, 13)
@@ -618,7 +616,7 @@ InaccessibleHere:
             sql = "INSERT INTO tblBIF " & _
                 "(intReg, datDate, strType, strClass, blnMulti, strEngine, blnRetract, blnTailwheel, BI_P1_day_SE, BI_Dual_day_SE, BI_P1_night_SE, BI_Dual_night_SE, BI_P1_day_ME, BI_P2_day_ME, BI_P3_day_ME," & _
                 " BI_Dual_day_ME, BI_P1_Night_ME, BI_P2_Night_ME, BI_P3_Night_ME, BI_Dual_Night_ME, BI_Simulator, BI_IFR, BI_Instructor )" & _
-                " VALUES (" & dliLogID & ", N'" & strDate & "', N'" & Vehicle & "', N'" & Pilot & "', " & intReq & ", N'" & strRegister & "', " & intcc & ", " & intTailwheel & ", " & _
+                " VALUES (" & intRegID & ", N'" & strDate & "', N'" & strBIFType & "', N'" & strBIFClass & "', " & intMulti & ", N'" & strBIFEngine & "', " & intRetract & ", " & intTailwheel & ", " & _
                 CStr(dblBI_P1_day_SE) & ", " & CStr(dblBI_Dual_day_SE) & ", " & CStr(dblBI_P1_night_SE) & ", " & CStr(dblBI_Dual_night_SE) & ", " & CStr(dblBI_P1_day_ME) & ", " & CStr(dblBI_P2_day_ME) & ", " & CStr(dblBI_P3_day_ME) & ", " & CStr(dblBI_Dual_day_ME) & ", " & CStr(dblBI_P1_Night_ME) & ", " & _
                 CStr(dblBI_P2_Night_ME) & ", " & CStr(dblBI_P3_Night_ME) & ", " & CStr(dblBI_Dual_Night_ME) & ", " & CStr(dblBI_Simulator) & ", " & CStr(dblBI_IFR) & ", " & CStr(dblBI_Instructor) & ")"
             Try
@@ -672,7 +670,7 @@ InaccessibleHere:
             rowLog("Simulator") = CDbl(GetString(strTest, 21))
             rowLog("IFR") = CDbl(GetString(strTest, 22))
             rowLog("Instructor") = CDbl(GetString(strTest, 23))
-            rowLog("InstApps") = CInt((GetString(strTest, 24)))
+            rowLog("InstApps") = CInt(GetString(strTest, 24))
             rowLog("DayLdg") = CInt(GetString(strTest, 25))
             rowLog("NightLdg") = CInt(GetString(strTest, 26))
             rowLog("NavAids") = GetString(strTest, 27)
@@ -704,7 +702,7 @@ InaccessibleHere:
 DataError:
         sr.Close()
         ' The message title names the section header that could not be found.
-        MsgBox("The eLog.txt is incorrectly formatted.", MsgBoxStyle.Critical, "" & strLogTXTfile & ":  error")
+        MsgBox("The eLog.txt is incorrectly formatted.", MsgBoxStyle.Critical, strSection & ":  error")
         ImportData = False
         Exit Function
     End Function
