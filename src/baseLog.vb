@@ -97,7 +97,6 @@ ErrHandler:
 
         Try
 
-            rda = Nothing
             rda = New SqlServerCe.SqlCeRemoteDataAccess()
             rda.InternetUrl = InternetUrl
             rda.LocalConnectionString = "Data Source=\Program Files\eLog\eLog.sdf"
@@ -266,7 +265,6 @@ ErrHandler:
         Dim intDayLdg, intNightLdg As Integer
         Dim strNavAids, strPlace, strRemarks As String
         Dim blnPending As Integer
-        Dim intValue As Integer = 1
         Dim rowData As String
         Dim strOwner As String
 
@@ -407,10 +405,10 @@ ErrHandler:
             sw.WriteLine("[eLog_BIF]")
 
             Dim intRegID As Integer
-            Dim dblTotlaBIF_P1_day_M, dblTotlaBIF_Dual_day_ME, dblTotlaBIF_P1_day_SE, dblTotlaBIF_Dual_day_SE As Double
-            Dim dblTotlaBIF_P1_night_ME, dblTotlaBIF_Dual_night_ME, dblTotlaBIF_P1_night_SE, dblTotlaBIF_Dual_night_SE As Double
-            Dim dblTotlaBIF_P2_day_M, dblTotlaBIF_P3_day_M, dblTotlaBIF_Sim, dblTotlaBIF_IFR, dblTotlaBIF_Instr As Double
-            Dim dblTotlaBIF_P2_night_M, dblTotlaBIF_P3_night_M As Double
+            Dim dblTotalBIF_P1_day_ME, dblTotalBIF_Dual_day_ME, dblTotalBIF_P1_day_SE, dblTotalBIF_Dual_day_SE As Double
+            Dim dblTotalBIF_P1_night_ME, dblTotalBIF_Dual_night_ME, dblTotalBIF_P1_night_SE, dblTotalBIF_Dual_night_SE As Double
+            Dim dblTotalBIF_P2_day_ME, dblTotalBIF_P3_day_ME, dblTotalBIF_Sim, dblTotalBIF_IFR, dblTotalBIF_Instr As Double
+            Dim dblTotalBIF_P2_night_ME, dblTotalBIF_P3_night_ME As Double
             Dim strDate As String
 
             RS = cmd.ExecuteReader()
@@ -426,77 +424,77 @@ ErrHandler:
                 blnTailwheel = CInt(RS.Item("blnTailwheel"))
                 strEngine = CStr(RS.Item("strEngine"))
                 If Not IsDBNull(RS.Item("BI_P1_day_SE")) Then
-                    dblTotlaBIF_P1_day_SE = Math.Round(CDbl(RS.Item("BI_P1_day_SE")), 2)
+                    dblTotalBIF_P1_day_SE = Math.Round(CDbl(RS.Item("BI_P1_day_SE")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_Dual_day_SE")) Then
-                    dblTotlaBIF_Dual_day_SE = Math.Round(CDbl(RS.Item("BI_Dual_day_SE")), 2)
+                    dblTotalBIF_Dual_day_SE = Math.Round(CDbl(RS.Item("BI_Dual_day_SE")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_P1_night_SE")) Then
-                    dblTotlaBIF_P1_night_SE = Math.Round(CDbl(RS.Item("BI_P1_night_SE")), 2)
+                    dblTotalBIF_P1_night_SE = Math.Round(CDbl(RS.Item("BI_P1_night_SE")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_Dual_night_SE")) Then
-                    dblTotlaBIF_Dual_night_SE = Math.Round(CDbl(RS.Item("BI_Dual_night_SE")), 2)
+                    dblTotalBIF_Dual_night_SE = Math.Round(CDbl(RS.Item("BI_Dual_night_SE")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_P1_day_ME")) Then
-                    dblTotlaBIF_P1_day_M = Math.Round(CDbl(RS.Item("BI_P1_day_ME")), 2)
+                    dblTotalBIF_P1_day_ME = Math.Round(CDbl(RS.Item("BI_P1_day_ME")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_P2_day_ME")) Then
-                    dblTotlaBIF_P2_day_M = Math.Round(CDbl(RS.Item("BI_P2_day_ME")), 2)
+                    dblTotalBIF_P2_day_ME = Math.Round(CDbl(RS.Item("BI_P2_day_ME")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_P3_day_ME")) Then
-                    dblTotlaBIF_P3_day_M = Math.Round(CDbl(RS.Item("BI_P3_day_ME")), 2)
+                    dblTotalBIF_P3_day_ME = Math.Round(CDbl(RS.Item("BI_P3_day_ME")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_Dual_day_ME")) Then
-                    dblTotlaBIF_Dual_day_ME = Math.Round(CDbl(RS.Item("BI_Dual_day_ME")), 2)
+                    dblTotalBIF_Dual_day_ME = Math.Round(CDbl(RS.Item("BI_Dual_day_ME")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_P1_night_ME")) Then
-                    dblTotlaBIF_P1_night_ME = Math.Round(CDbl(RS.Item("BI_P1_night_ME")), 2)
+                    dblTotalBIF_P1_night_ME = Math.Round(CDbl(RS.Item("BI_P1_night_ME")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_P2_night_ME")) Then
-                    dblTotlaBIF_P2_night_M = Math.Round(CDbl(RS.Item("BI_P2_night_ME")), 2)
+                    dblTotalBIF_P2_night_ME = Math.Round(CDbl(RS.Item("BI_P2_night_ME")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_P3_night_ME")) Then
-                    dblTotlaBIF_P3_night_M = Math.Round(CDbl(RS.Item("BI_P3_night_ME")), 2)
+                    dblTotalBIF_P3_night_ME = Math.Round(CDbl(RS.Item("BI_P3_night_ME")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_Dual_night_ME")) Then
-                    dblTotlaBIF_Dual_night_ME = Math.Round(CDbl(RS.Item("BI_Dual_night_ME")), 2)
+                    dblTotalBIF_Dual_night_ME = Math.Round(CDbl(RS.Item("BI_Dual_night_ME")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_Simulator")) Then
-                    dblTotlaBIF_Sim = Math.Round(CDbl(RS.Item("BI_Simulator")), 2)
+                    dblTotalBIF_Sim = Math.Round(CDbl(RS.Item("BI_Simulator")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_IFR")) Then
-                    dblTotlaBIF_IFR = Math.Round(CDbl(RS.Item("BI_IFR")), 2)
+                    dblTotalBIF_IFR = Math.Round(CDbl(RS.Item("BI_IFR")), 2)
                 End If
                 If Not IsDBNull(RS.Item("BI_Instructor")) Then
-                    dblTotlaBIF_Instr = Math.Round(CDbl(RS.Item("BI_Instructor")), 2)
+                    dblTotalBIF_Instr = Math.Round(CDbl(RS.Item("BI_Instructor")), 2)
                 End If
 
                 rowData = CStr(intRegID) & " ^ " & strDate & " ^ " & strType & " ^ " & strClass & " ^ " & CStr(blnMulti) & " ^ " & _
-                CStr(blnRetract) & " ^ " & CStr(blnTailwheel) & " ^ " & strEngine & " ^ " & CStr(dblTotlaBIF_P1_day_SE) & " ^ " & _
-                CStr(dblTotlaBIF_Dual_day_SE) & " ^ " & CStr(dblTotlaBIF_P1_night_SE) & " ^ " & CStr(dblTotlaBIF_Dual_night_SE) & " ^ " & _
-                CStr(dblTotlaBIF_P1_day_M) & " ^ " & CStr(dblTotlaBIF_P2_day_M) & " ^ " & CStr(dblTotlaBIF_P3_day_M) & " ^ " & _
-                CStr(dblTotlaBIF_Dual_day_ME) & " ^ " & CStr(dblTotlaBIF_P1_night_ME) & " ^ " & CStr(dblTotlaBIF_P2_night_M) & " ^ " & _
-                CStr(dblTotlaBIF_P3_night_M) & " ^ " & CStr(dblTotlaBIF_Dual_night_ME) & " ^ " & CStr(dblTotlaBIF_Sim) & " ^ " & _
-                CStr(dblTotlaBIF_IFR) & " ^ " & CStr(dblTotlaBIF_Instr)
+                CStr(blnRetract) & " ^ " & CStr(blnTailwheel) & " ^ " & strEngine & " ^ " & CStr(dblTotalBIF_P1_day_SE) & " ^ " & _
+                CStr(dblTotalBIF_Dual_day_SE) & " ^ " & CStr(dblTotalBIF_P1_night_SE) & " ^ " & CStr(dblTotalBIF_Dual_night_SE) & " ^ " & _
+                CStr(dblTotalBIF_P1_day_ME) & " ^ " & CStr(dblTotalBIF_P2_day_ME) & " ^ " & CStr(dblTotalBIF_P3_day_ME) & " ^ " & _
+                CStr(dblTotalBIF_Dual_day_ME) & " ^ " & CStr(dblTotalBIF_P1_night_ME) & " ^ " & CStr(dblTotalBIF_P2_night_ME) & " ^ " & _
+                CStr(dblTotalBIF_P3_night_ME) & " ^ " & CStr(dblTotalBIF_Dual_night_ME) & " ^ " & CStr(dblTotalBIF_Sim) & " ^ " & _
+                CStr(dblTotalBIF_IFR) & " ^ " & CStr(dblTotalBIF_Instr)
 
                 sw.WriteLine(rowData)
 
                 'reset
-                dblTotlaBIF_P1_day_SE = 0
-                dblTotlaBIF_Dual_day_SE = 0
-                dblTotlaBIF_P1_night_SE = 0
-                dblTotlaBIF_Dual_night_SE = 0
-                dblTotlaBIF_P1_day_M = 0
-                dblTotlaBIF_P2_day_M = 0
-                dblTotlaBIF_P3_day_M = 0
-                dblTotlaBIF_Dual_day_ME = 0
-                dblTotlaBIF_P1_night_ME = 0
-                dblTotlaBIF_P2_night_M = 0
-                dblTotlaBIF_P3_night_M = 0
-                dblTotlaBIF_Dual_night_ME = 0
-                dblTotlaBIF_Sim = 0
-                dblTotlaBIF_IFR = 0
-                dblTotlaBIF_Instr = 0
+                dblTotalBIF_P1_day_SE = 0
+                dblTotalBIF_Dual_day_SE = 0
+                dblTotalBIF_P1_night_SE = 0
+                dblTotalBIF_Dual_night_SE = 0
+                dblTotalBIF_P1_day_ME = 0
+                dblTotalBIF_P2_day_ME = 0
+                dblTotalBIF_P3_day_ME = 0
+                dblTotalBIF_Dual_day_ME = 0
+                dblTotalBIF_P1_night_ME = 0
+                dblTotalBIF_P2_night_ME = 0
+                dblTotalBIF_P3_night_ME = 0
+                dblTotalBIF_Dual_night_ME = 0
+                dblTotalBIF_Sim = 0
+                dblTotalBIF_IFR = 0
+                dblTotalBIF_Instr = 0
 
             Loop
 
@@ -896,33 +894,32 @@ FoundField:
     'Converts x.xxx into x:xx Hrs
     Function Hm(ByVal dblInput As Double) As String
 
-        Dim dblHrs_encoded, dblMin_encoded As Double
+        Dim dblMin_encoded As Double
 
-        Dim dblHrs As Integer = Int(dblInput)
-        If Math.Round(dblInput - dblHrs, 1) = 0 Then dblMin_encoded = 0
-        If Math.Round(dblInput - dblHrs, 1) = 0.1 Then dblMin_encoded = 5
-        If Math.Round(dblInput - dblHrs, 1) = 0.2 Then dblMin_encoded = 10
-        If Math.Round(dblInput - dblHrs, 2) = 0.25 Then dblMin_encoded = 15
-        If Math.Round(dblInput - dblHrs, 1) = 0.3 Then dblMin_encoded = 20
-        If Math.Round(dblInput - dblHrs, 1) = 0.4 Then dblMin_encoded = 25
-        If Math.Round(dblInput - dblHrs, 1) = 0.5 Then dblMin_encoded = 30
-        If Math.Round(dblInput - dblHrs, 1) = 0.6 Then dblMin_encoded = 35
-        If Math.Round(dblInput - dblHrs, 1) = 0.7 Then dblMin_encoded = 40
-        If Math.Round(dblInput - dblHrs, 1) = 0.8 Then dblMin_encoded = 50
-        If Math.Round(dblInput - dblHrs, 2) = 0.75 Then dblMin_encoded = 45
-        If Math.Round(dblInput - dblHrs, 1) = 0.9 Then dblMin_encoded = 55
-        Dim strHrs As String = CStr(dblHrs)
+        Dim intHrs As Integer = Int(dblInput)
+        If Math.Round(dblInput - intHrs, 1) = 0 Then dblMin_encoded = 0
+        If Math.Round(dblInput - intHrs, 1) = 0.1 Then dblMin_encoded = 5
+        If Math.Round(dblInput - intHrs, 1) = 0.2 Then dblMin_encoded = 10
+        If Math.Round(dblInput - intHrs, 2) = 0.25 Then dblMin_encoded = 15
+        If Math.Round(dblInput - intHrs, 1) = 0.3 Then dblMin_encoded = 20
+        If Math.Round(dblInput - intHrs, 1) = 0.4 Then dblMin_encoded = 25
+        If Math.Round(dblInput - intHrs, 1) = 0.5 Then dblMin_encoded = 30
+        If Math.Round(dblInput - intHrs, 1) = 0.6 Then dblMin_encoded = 35
+        If Math.Round(dblInput - intHrs, 1) = 0.7 Then dblMin_encoded = 40
+        If Math.Round(dblInput - intHrs, 1) = 0.8 Then dblMin_encoded = 50
+        If Math.Round(dblInput - intHrs, 2) = 0.75 Then dblMin_encoded = 45
+        If Math.Round(dblInput - intHrs, 1) = 0.9 Then dblMin_encoded = 55
+        Dim strHrs As String = CStr(intHrs)
         Dim strMin As String = CStr(dblMin_encoded)
         If Len(strMin) = 1 Then strMin = "0" & strMin
-        Dim sumString As String = strHrs & ":" & strMin
-        Hm = sumString
+        Hm = strHrs & ":" & strMin
 
     End Function
 
     'HH:MM (converts to floating point -> x.xx)
     Function Mh(ByVal strInput As String) As Double
 
-        Dim dblHrs, dblMin_encoded As Double
+        Dim dblMin_encoded As Double
         Dim intHrs, intMin, intPos As Integer
         If IsDBNull(strInput) Or IsNothing(strInput) Or strInput = "" Then
             Mh = 0
@@ -1043,13 +1040,13 @@ FoundField:
 
         If System.IO.File.Exists("\" & strStorageCard & "\eLog backup\eLog.sdf") Then
             Dim fi As New System.IO.FileInfo("\" & strStorageCard & "\eLog backup\eLog.sdf")
-            lngStorageDBSize = CLng(fi.Length)
+            lngStorageDBSize = fi.Length
         End If
 
         'copy elog.sdf to SC
         If System.IO.File.Exists("\Program Files\eLog\eLog.sdf") Then
             Dim fi As New System.IO.FileInfo("\Program Files\eLog\eLog.sdf")
-            lngLocalDBsize = CLng(fi.Length)
+            lngLocalDBsize = fi.Length
             'XP bug
             If lngLocalDBsize >= lngStorageDBSize Then
                 System.IO.File.Copy("\Program Files\eLog\eLog.sdf", "\" & strStorageCard & "\eLog backup\eLog.sdf", True)
@@ -1134,11 +1131,11 @@ FoundField:
         'Description: Removes 'apostrophes'; 'single quotes' from input string
         '---------------------------------------------------------------------------------------
 
-        Dim loopCounter, lngStrLen As Integer
+        Dim loopCounter, intStrLen As Integer
 
         Try
-            lngStrLen = Len(strString)
-            For loopCounter = 1 To lngStrLen
+            intStrLen = Len(strString)
+            For loopCounter = 1 To intStrLen
                 If Mid(strString, loopCounter, 1) = "'" Then
                     Mid(strString, loopCounter, 1) = " "
                 End If
