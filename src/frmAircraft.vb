@@ -6,7 +6,7 @@ Public Class frmAircraft
     ''' Registrations in the same order as the rows of lstView, so a row index is also an index into
     ''' this array.
     ''' </summary>
-    Private A() As String
+    Private aircraftArray() As String
 
     Public Sub New()
         MyBase.New()
@@ -74,17 +74,17 @@ Public Class frmAircraft
         Dim sql As String
         Dim rdr As SqlCeDataReader
         Dim Reg As String
-        Dim i As String
+        Dim i As Integer
 
         ClearControls()
         btnUpdate.Visible = False
         btnDelete.Visible = True
         btnNew.Visible = True
 
-        i = lstView.SelectedIndices(0).ToString
-        ' This relies on bindAircraft having filled A in the same order that it added the list
+        i = lstView.SelectedIndices(0)
+        ' This relies on bindAircraft having filled aircraftArray in the same order that it added the list
         ' rows.
-        Reg = A(CInt(i))
+        Reg = aircraftArray(i)
         btnSearch.Visible = False
         btnAll.Visible = False
 
@@ -137,11 +137,11 @@ Public Class frmAircraft
         Dim itm As New ListViewItem
         Dim reg As String
         Dim count As Integer
-        Dim Name As New ListViewItem.ListViewSubItem
+        Dim Make As New ListViewItem.ListViewSubItem
         Dim Type As New ListViewItem.ListViewSubItem
 
         cmd = New SqlCeCommand(sql, cn)
-        ' The count is shown in lblRecords and sizes A. When it is zero, the list is emptied and A
+        ' The count is shown in lblRecords and sizes aircraftArray. When it is zero, the list is emptied and aircraftArray
         ' keeps its previous contents.
         count = RowCount(cmd)
         If count = 0 Then
@@ -154,8 +154,8 @@ Public Class frmAircraft
             lblRecords.Text = CStr(count) & " Records."
         End If
 
-        ' ReDim takes an upper bound, so 3 rows give A(0) to A(3). The last slot stays Nothing.
-        ReDim A(count)
+        ' ReDim takes an upper bound, so 3 rows give aircraftArray(0) to aircraftArray(3). The last slot stays Nothing.
+        ReDim aircraftArray(count)
         count = 0
         Try
             rdr = cmd.ExecuteReader
@@ -165,20 +165,20 @@ Public Class frmAircraft
                     reg = CStr(rdr.Item("strReg"))
                     itm = New ListViewItem(reg)
                     Type = New ListViewItem.ListViewSubItem
-                    Name = New ListViewItem.ListViewSubItem
+                    Make = New ListViewItem.ListViewSubItem
                     Type.Text = rdr.Item("strType")
                     If Not IsDBNull(rdr.Item("strMake")) Then
-                        Name.Text = rdr.Item("strMake")
+                        Make.Text = rdr.Item("strMake")
                     Else
-                        Name.Text = "<None>"
+                        Make.Text = "<None>"
                     End If
                     itm.SubItems.Add(Type)
-                    itm.SubItems.Add(Name)
+                    itm.SubItems.Add(Make)
                     lstView.Items.Add(itm)
                     itm = Nothing
                     Type = Nothing
-                    Name = Nothing
-                    A(count) = reg
+                    Make = Nothing
+                    aircraftArray(count) = reg
                     count += 1
                 Loop
             End With
@@ -312,14 +312,14 @@ Public Class frmAircraft
         Dim multi As Boolean
         'had to change ME to single also eg.
 
-        On Error GoTo l2
+        On Error GoTo ErrHandler
 
         sql = "SELECT tblAircraft.blnMulti, tblAircraft.strreg FROM tblAircraft " & _
               "WHERE tblAircraft.strReg = @reg"
         Cmd = New SqlCeCommand(sql, cn)
         Cmd.Parameters.Add(New SqlCeParameter("@reg", txtOrgReg.Text))
         ' ExecuteScalar returns the first column of the first row, which is blnMulti. If no row
-        ' matches, the result is Nothing and ToString raises an error, which ends in l2.
+        ' matches, the result is Nothing and ToString raises an error, which ends in ErrHandler.
         multi = CBool(Trim(Cmd.ExecuteScalar.ToString))
         Cmd = Nothing
 
@@ -328,11 +328,11 @@ Public Class frmAircraft
             Exit Function
         End If
 
-l1:
+ExitHere:
         Exit Function
-' Any error resumes at l1 and leaves the function with its default False, so no hours are moved.
-l2:
-        Resume l1
+' Any error resumes at ExitHere and leaves the function with its default False, so no hours are moved.
+ErrHandler:
+        Resume ExitHere
     End Function
 
     Private Sub tbCntrl_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbCntrl.SelectedIndexChanged

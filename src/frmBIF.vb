@@ -2,10 +2,10 @@ Option Explicit On
 Public Class frmBIF
     ''' <summary>
     ''' Holds intReg for each list row, indexed like the ListView items. bindBif fills both in the
-    ''' same loop, so A(i) is the key of item i. Anything that sorts, filters or inserts rows in the
-    ''' list must rebuild A the same way.
+    ''' same loop, so bifArray(i) is the key of item i. Anything that sorts, filters or inserts rows in the
+    ''' list must rebuild bifArray the same way.
     ''' </summary>
-    Dim A() As Integer
+    Dim bifArray() As Integer
     'key id values for listview
     Private Sub frmBIF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Setting the date fires txtDate_TextChanged, which shows both Update buttons because tab
@@ -27,7 +27,7 @@ Public Class frmBIF
         Label9.Visible = False
         BI_summed = False
     End Sub
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbCntrl.SelectedIndexChanged
+    Private Sub tbCntrl_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbCntrl.SelectedIndexChanged
         ' Index 2 is the Summary page.
         Select Case tbCntrl.SelectedIndex
             Case 2
@@ -90,20 +90,20 @@ Public Class frmBIF
 
         sql = "SELECT intReg AS Expr1, tblBIF.* FROM  tblBIF ORDER BY intReg DESC"
         Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn)
-        ' numRows first holds the row count, used to size A and for the label. It is then reset
+        ' numRows first holds the row count, used to size bifArray and for the label. It is then reset
         ' and reused as the position of each row while reading.
         numRows = RowCount(cmd)
-        ' On an empty table the list is cleared and False is returned. A keeps whatever it held
+        ' On an empty table the list is cleared and False is returned. bifArray keeps whatever it held
         ' before.
         If numRows = 0 Then
             lstView.Clear()
             lblRecords.Text = CStr(numRows) & " Records."
-            MsgBox("No matching records could be found", 16, "No data")
+            MsgBox("No matching records could be found", MsgBoxStyle.Critical, "No data")
             Return False
         End If
-        ' ReDim A(n) gives indices 0 to n, one more than the row count. For example, 3 rows give
-        ' A(0)..A(3), and A(3) stays 0.
-        ReDim A(numRows)
+        ' ReDim bifArray(n) gives indices 0 to n, one more than the row count. For example, 3 rows give
+        ' bifArray(0)..bifArray(3), and bifArray(3) stays 0.
+        ReDim bifArray(numRows)
         lblRecords.Text = CStr(numRows) & " Records."
         numRows = 0
         Try
@@ -126,16 +126,16 @@ Public Class frmBIF
                 lstView.Items.Add(myList)
                 myList = Nothing
                 mList = Nothing
-                ' The query sorts by intReg descending, so A(0) holds the highest key and matches
+                ' The query sorts by intReg descending, so bifArray(0) holds the highest key and matches
                 ' the top list row.
-                A(numRows) = CInt(reader("intReg"))
+                bifArray(numRows) = CInt(reader("intReg"))
                 numRows = numRows + 1
             End While
             reader.Close()
             reader = Nothing
             Return True
         Catch exp As Exception
-            MsgBox(exp.Message, 16, "Bind eLog error")
+            MsgBox(exp.Message, MsgBoxStyle.Critical, "Bind eLog error")
         End Try
 
 
@@ -151,7 +151,7 @@ Public Class frmBIF
         btnUpdate1.Visible = True
     End Sub
   
-    Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
+    Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
         bindBif()
     End Sub
 
@@ -313,7 +313,7 @@ Public Class frmBIF
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         ' Delete initials entry and aircraft table entry
         sql = "DELETE  FROM tblBIF WHERE(intReg = N'" & SqlText(txtReg.Text) & "')"
-        If sqlDB(sql) > 0 Then MsgBox("Initial entry deleted", 64, "Deleted")
+        If sqlDB(sql) > 0 Then MsgBox("Initial entry deleted", MsgBoxStyle.Information, "Deleted")
 
         sql = "DELETE  FROM tblAircraft WHERE(strReg = N'" & SqlText(txtReg.Text) & "')"
         sqlDB(sql)
@@ -326,12 +326,12 @@ Public Class frmBIF
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         If UpdateDB() Then
-            MsgBox("Intial record updated", 64, "Succesful update")
+            MsgBox("Intial record updated", MsgBoxStyle.Information, "Succesful update")
             btnUpdate.Visible = False
             btnUpdate1.Visible = False
 
         Else
-            MsgBox("Initial record not updated", 16, "Unsuccesful update")
+            MsgBox("Initial record not updated", MsgBoxStyle.Critical, "Unsuccesful update")
             btnUpdate.Visible = False
             btnUpdate1.Visible = False
         End If
@@ -446,7 +446,7 @@ Public Class frmBIF
                     dtb_time_2 = Nz(txtBI_P2_Day.Text) + Nz(txtBI_P3_Day.Text) + Nz(txtBI_P2_Night.Text) + Nz(txtBI_P3_Night.Text)
                 End If
                 If dtb_time_2 > 0 Then
-                    MsgBox("P2 or P3 times are not valid for single engine aircraft", 16, "Invalid data")
+                    MsgBox("P2 or P3 times are not valid for single engine aircraft", MsgBoxStyle.Critical, "Invalid data")
                     Exit Function
                 End If
             End If
@@ -478,7 +478,7 @@ Public Class frmBIF
             ClearControls()
             Return newEntry
         Catch exp As Exception
-            MsgBox(exp.Message, 16, "Update logbook error")
+            MsgBox(exp.Message, MsgBoxStyle.Critical, "Update logbook error")
 
         End Try
 
@@ -500,12 +500,12 @@ Public Class frmBIF
 
     Private Sub btnUpdate1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate1.Click
         If UpdateDB() Then
-            MsgBox("Intial record updated", 64, "Succesful update")
+            MsgBox("Intial record updated", MsgBoxStyle.Information, "Succesful update")
             btnUpdate.Visible = False
             btnUpdate1.Visible = False
 
         Else
-            MsgBox("Initial record not updated", 16, "Unsuccesful update")
+            MsgBox("Initial record not updated", MsgBoxStyle.Critical, "Unsuccesful update")
             btnUpdate.Visible = False
             btnUpdate1.Visible = False
         End If
@@ -573,10 +573,10 @@ Public Class frmBIF
             Exit Sub
         End If
         '**************** must set to reflect the register field for listview below
-        Dim indexList As Integer = CLng(lstView.SelectedIndices(0).ToString)
-        ' The row position is turned into the table key through A. This relies on the list still
+        Dim indexList As Integer = lstView.SelectedIndices(0)
+        ' The row position is turned into the table key through bifArray. This relies on the list still
         ' matching the last bindBif.
-        Dim index As Integer = A(indexList)
+        Dim index As Integer = bifArray(indexList)
         ClearControls()
         Dim reader As SqlServerCe.SqlCeDataReader
         ' This local sql hides the shared sql variable used by the other methods.
@@ -593,8 +593,8 @@ Public Class frmBIF
             dtbDate = CDate(reader("datDate"))
             dateFormat = dtbDate.ToString("dd MMM yyyy")
             txtDate.Text = dateFormat
-            Dim strReg As Integer = CInt(reader("intReg"))
-            txtReg.Text = CStr(strReg)
+            Dim intReg As Integer = CInt(reader("intReg"))
+            txtReg.Text = CStr(intReg)
             txtType.Text = reader("strType")
             cmbEngine.Text = reader("strEngine")
             cmbClass.Text = reader("strClass")
@@ -737,7 +737,7 @@ Public Class frmBIF
             End If
 
         Catch exp As Exception
-            MsgBox(exp.Message, 16, "Fill in controls module")
+            MsgBox(exp.Message, MsgBoxStyle.Critical, "Fill in controls module")
 
         Finally
             If Not reader Is Nothing Then reader.Close()

@@ -7,7 +7,7 @@ Partial Public Class frmCoPilots
     ''' Names in list order, so a row index in lstView picks the same co-pilot's name here.
     ''' lstView_SelectedIndexChanged depends on this.
     ''' </summary>
-    Dim A() As String
+    Dim coPilotsArray() As String
 
 	Public Sub New()
 		MyBase.New()
@@ -52,30 +52,30 @@ Partial Public Class frmCoPilots
         Dim cmd As SqlCeCommand
         Dim dr As SqlCeDataReader
         Dim itemX As New ListViewItem
-        Dim resp As Integer
-        Dim roName As String
+        Dim countRows As Integer
+        Dim coPilotName As String
         Dim subItem As New ListViewItem.ListViewSubItem
 
         cmd = New SqlCeCommand(sql, cn)
-        resp = RowCount(cmd)
-        ' With no matching rows, the list is emptied and the names in A are left as they were.
-        If resp = 0 Then
+        countRows = RowCount(cmd)
+        ' With no matching rows, the list is emptied and the names in coPilotsArray are left as they were.
+        If countRows = 0 Then
             lstView.Items.Clear()
-            lblRecords.Text = resp & " Records."
+            lblRecords.Text = countRows & " Records."
             MsgBox("No records could be found", MsgBoxStyle.Critical, "No data")
             Return False
         End If
-        lblRecords.Text = resp & " Records."
+        lblRecords.Text = countRows & " Records."
 
-        ' VB ReDim sets the upper bound, so 3 rows give A(0) to A(3). The extra slot stays empty.
-        ReDim A(resp)
-        resp = 0
+        ' VB ReDim sets the upper bound, so 3 rows give coPilotsArray(0) to coPilotsArray(3). The extra slot stays empty.
+        ReDim coPilotsArray(countRows)
+        countRows = 0
         Try
             dr = cmd.ExecuteReader()
             lstView.Items.Clear()
             While dr.Read() = True
-                roName = dr.Item("strName") 'CO Pilot Name
-                itemX = New ListViewItem(roName)
+                coPilotName = dr.Item("strName") 'CO Pilot Name
+                itemX = New ListViewItem(coPilotName)
                 subItem = New ListViewItem.ListViewSubItem
                 If IsDBNull(dr.Item("strPhone")) = False Then
                     subItem.Text = dr.Item("strPhone")
@@ -85,8 +85,8 @@ Partial Public Class frmCoPilots
                 itemX = Nothing
                 subItem = Nothing
 
-                A(resp) = roName
-                resp = resp + 1
+                coPilotsArray(countRows) = coPilotName
+                countRows = countRows + 1
             End While
             dr.Close()
             dr = Nothing
@@ -119,7 +119,7 @@ Partial Public Class frmCoPilots
     End Sub
 
     Private Sub lstView_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstView.SelectedIndexChanged
-        Dim eff As String
+        Dim SelectedIndex As String
         Dim strSql As String
         Dim cmd As SqlCeCommand
         Dim dr As SqlCeDataReader
@@ -131,14 +131,14 @@ Partial Public Class frmCoPilots
         btnUpdate.Visible = False
         btnDelete.Visible = True
         btnNew.Visible = True
-        eff = lstView.SelectedIndices(0).ToString
+        SelectedIndex = lstView.SelectedIndices(0).ToString
         ' Quotes are doubled so a name such as O'Neil stays inside the SQL string literal.
-        Dim qq As String = Replace(A(eff), "'", "''")
+        Dim coPilotName As String = Replace(coPilotsArray(SelectedIndex), "'", "''")
 
         btnRefresh.Visible = False
         btnAll.Visible = False
 
-        strSql = "SELECT tblCoPilots.strName, * FROM tblCoPilots WHERE strName  = '" & qq & "' "
+        strSql = "SELECT tblCoPilots.strName, * FROM tblCoPilots WHERE strName  = '" & coPilotName & "' "
         'strName, strPhone,strNotes, blnArchive
 
         cmd = New SqlCeCommand(strSql, cn)
@@ -222,22 +222,22 @@ Partial Public Class frmCoPilots
     End Sub
     Private Function UpdateDB() As Boolean
         Dim orgName As String
-        Dim arch As Integer
-        Dim existName As String
+        Dim archive As Integer
+        Dim newName As String
         Dim rows As Integer
 
         ' Hidden field holding the name as loaded. The WHERE clause uses it, so a renamed co-pilot
         ' updates the existing row instead of adding a new one.
         orgName = txtOrgName.Text 'Original Name for update purposes if update
-        arch = CheckBoxVal(chkArchive)
-        existName = Replace(txtName.Text, "'", "''")
+        archive = CheckBoxVal(chkArchive)
+        newName = Replace(txtName.Text, "'", "''")
         Try
             ' Empty means nothing was loaded from the list, either after New or on a fresh form.
             If orgName = "" Then    'This is an insert rather than an update
-                sql = " INSERT INTO tblCoPilots (strName, strPhone, strNotes, blnArchive) VALUES (N'" & existName & "', N'" & Replace(txtTel.Text, "'", "''") & "', N'" & Replace(txtNotes.Text, "'", "''") & "', " & arch & ")"
+                sql = " INSERT INTO tblCoPilots (strName, strPhone, strNotes, blnArchive) VALUES (N'" & newName & "', N'" & Replace(txtTel.Text, "'", "''") & "', N'" & Replace(txtNotes.Text, "'", "''") & "', " & archive & ")"
                 rows = sqlDB(sql)
             Else
-                sql = "UPDATE tblCoPilots SET strName = N'" & existName & "', strPhone = N'" & Replace(txtTel.Text, "'", "''") & "', strNotes = N'" & Replace(txtNotes.Text, "'", "''") & "', " & "blnArchive = " & arch & " WHERE (strName = N'" & Replace(orgName, "'", "''") & "')"
+                sql = "UPDATE tblCoPilots SET strName = N'" & newName & "', strPhone = N'" & Replace(txtTel.Text, "'", "''") & "', strNotes = N'" & Replace(txtNotes.Text, "'", "''") & "', " & "blnArchive = " & archive & " WHERE (strName = N'" & Replace(orgName, "'", "''") & "')"
                 rows = sqlDB(sql)
             End If
             Return rows > 0

@@ -9,7 +9,7 @@ Public Class frmLog
     ''' <summary>
     ''' Holds the ID of each Summary row, indexed like the ListView items.
     ''' </summary>
-    Dim A() As Long
+    Dim logArray() As Long
     Dim blnHrsMin As Boolean
 
     ' The hour columns; the capacity and the aircraft's engines name the one a time goes to.
@@ -68,7 +68,7 @@ Public Class frmLog
             MsgBox("No records could be found", MsgBoxStyle.Critical, "No data")
             Return False
         End If
-        ReDim A(numRows)
+        ReDim logArray(numRows)
         lblRecords.Text = CStr(numRows) & " Records."
         numRows = 0
         Try
@@ -79,7 +79,7 @@ Public Class frmLog
                 itm.SubItems.Add(CStr(rdr.Item("strRegn")))
                 If Not IsDBNull(rdr.Item("strRte")) Then itm.SubItems.Add(CStr(rdr.Item("strRte")))
                 lstView.Items.Add(itm)
-                A(numRows) = CLng(rdr.Item("ID"))
+                logArray(numRows) = CLng(rdr.Item("ID"))
                 numRows += 1
             Loop
             rdr.Close()
@@ -91,7 +91,7 @@ Public Class frmLog
 
     Private Sub lstView_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstView.SelectedIndexChanged
         If lstView.SelectedIndices.Count = 0 Then Exit Sub
-        Dim lngID As Long = A(lstView.SelectedIndices(0))
+        Dim lngID As Long = logArray(lstView.SelectedIndices(0))
         ClearControls()
         Dim cmd As New SqlCeCommand("SELECT * FROM tblLogtxt WHERE (ID = @id)", cn)
         cmd.Parameters.Add(New SqlCeParameter("@id", lngID))
@@ -168,7 +168,7 @@ Public Class frmLog
             Dim dblNight As Double = Hours(txtNight)
             Dim strEngine As String = SingleMulti(cmbReg.Text)
             If strEngine = "SE" And (cmbCapacity.Text = "P2" Or cmbCapacity.Text = "P3") Then
-                MsgBox("P2 or P3 times are not valid for single engine aircraft", 16, "Invalid data")
+                MsgBox("P2 or P3 times are not valid for single engine aircraft", MsgBoxStyle.Critical, "Invalid data")
                 Exit Function
             End If
             Dim strDayCol As String = cmbCapacity.Text & "_day_" & strEngine
@@ -227,7 +227,7 @@ Public Class frmLog
             ' Clearing empties txtID, so the next save from the cleared form is a new entry.
             ClearControls()
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Update logbook error")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Update logbook error")
         End Try
     End Function
 
@@ -270,9 +270,9 @@ Public Class frmLog
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         If UpdateDB() Then
-            MsgBox("Log entry updated", 64, "Succesful update")
+            MsgBox("Log entry updated", MsgBoxStyle.Information, "Succesful update")
         Else
-            MsgBox("Log entry not updated", 16, "Unsuccesful update")
+            MsgBox("Log entry not updated", MsgBoxStyle.Critical, "Unsuccesful update")
         End If
         btnUpdate.Visible = False
     End Sub
@@ -280,7 +280,7 @@ Public Class frmLog
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Dim cmd As New SqlCeCommand("DELETE FROM tblLogtxt WHERE (ID = @id)", cn)
         cmd.Parameters.Add(New SqlCeParameter("@id", CLng(txtID.Text)))
-        If cmd.ExecuteNonQuery() > 0 Then MsgBox("Log entry deleted", 64, "Deleted")
+        If cmd.ExecuteNonQuery() > 0 Then MsgBox("Log entry deleted", MsgBoxStyle.Information, "Deleted")
         ClearControls()
         tbCntrl.Focus()
         btnDelete.Visible = False

@@ -144,8 +144,7 @@ Public Class frmMain
                 'Add the initial bring in summary because it is the start summary, not a flight
                 sum += SumBringIn()
 
-                Dim total As String = sum
-                lblSummary1.Text = total & " hrs / " & count & " records"
+                lblSummary1.Text = sum & " hrs / " & count & " records"
             End If
         Else
             btnSQL.Visible = True
