@@ -119,7 +119,7 @@ Partial Public Class frmCoPilots
     End Sub
 
     Private Sub lstView_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstView.SelectedIndexChanged
-        Dim SelectedIndex As String
+        Dim SelectedIndex As Integer
         Dim strSql As String
         Dim cmd As SqlCeCommand
         Dim dr As SqlCeDataReader
@@ -131,7 +131,7 @@ Partial Public Class frmCoPilots
         btnUpdate.Visible = False
         btnDelete.Visible = True
         btnNew.Visible = True
-        SelectedIndex = lstView.SelectedIndices(0).ToString
+        SelectedIndex = lstView.SelectedIndices(0)
         ' Quotes are doubled so a name such as O'Neil stays inside the SQL string literal.
         Dim coPilotName As String = Replace(coPilotsArray(SelectedIndex), "'", "''")
 

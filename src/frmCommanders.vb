@@ -126,7 +126,7 @@ Public Class frmCommanders
 
     Private Sub lstView_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstView.SelectedIndexChanged
 
-        Dim SelectedIndex As String
+        Dim SelectedIndex As Integer
         Dim rsMain As System.Data.SqlServerCe.SqlCeDataReader
         Dim sqlSelect As String
 
@@ -142,11 +142,11 @@ Public Class frmCommanders
         btnUpdate.Visible = False
         btnDelete.Visible = True
         btnNew.Visible = True
-        SelectedIndex = CStr(lstView.SelectedIndices.Item(0))
+        SelectedIndex = lstView.SelectedIndices.Item(0)
 
         ' Quotes are doubled so a name such as O'Neil becomes O''Neil and stays inside the SQL
         ' literal.
-        commanderName = Replace(commandersArray(CInt(SelectedIndex)), "'", "''")
+        commanderName = Replace(commandersArray(SelectedIndex), "'", "''")
 
         btnRefresh.Visible = False
         btnAll.Visible = False
